@@ -8,7 +8,6 @@ namespace Inventor
     [global::System.Runtime.InteropServices.GuidAttribute("A907AEAF-A78F-11D5-8DF8-0010B541CAA8")]
     [global::System.Runtime.InteropServices.ComImport()]
     [global::System.Runtime.InteropServices.InterfaceTypeAttribute(global::System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
-    [global::System.Runtime.InteropServices.TypeIdentifierAttribute()]
     public partial interface Border
     {
         /// <summary>
@@ -32,7 +31,6 @@ namespace Inventor
     [global::System.Runtime.InteropServices.GuidAttribute("5DF86063-6B16-11D3-B794-0060B0F159EF")]
     [global::System.Runtime.InteropServices.ComImport()]
     [global::System.Runtime.InteropServices.InterfaceTypeAttribute(global::System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
-    [global::System.Runtime.InteropServices.TypeIdentifierAttribute()]
     public partial interface Box2d
     {
         /// <summary>

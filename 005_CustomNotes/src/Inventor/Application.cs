@@ -9,7 +9,6 @@ namespace Inventor
     [global::System.Runtime.InteropServices.ComImport()]
     [global::System.Runtime.InteropServices.InterfaceTypeAttribute(global::System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
     [global::System.Reflection.DefaultMemberAttribute("Type")]
-    [global::System.Runtime.InteropServices.TypeIdentifierAttribute()]
     public partial interface Application
     {
         /// <summary>
@@ -68,5 +67,13 @@ namespace Inventor
         }
 
 
+        global::Inventor.Documents Documents { get; }
+        global::Inventor.FileManager FileManager { get; }
+        global::Inventor.TransientObjects TransientObjects { get; }
+        global::Inventor.DocumentTypeEnum ActiveDocumentType { get; }
+        bool ScreenUpdating { get; set; }
+        global::Inventor.UserInterfaceManager UserInterfaceManager { get; }
+        global::Inventor.CommandManager CommandManager { get; }
+        bool Visible { get; set; }
     }
 }

@@ -11,7 +11,6 @@ namespace Inventor
 /// Values are fixed by the COM type library and are passed to Inventor as-is; renumbering or
 /// reordering members would send the wrong alignment code.
 /// </summary>
-[TypeIdentifier("D98A091D-3A0F-4C3E-B36E-61F62068D488", "Inventor.HorizontalTextAlignmentEnum")]
 [Guid("782BCF4E-8684-4517-9BF9-543F72EA46D3")]
 public enum HorizontalTextAlignmentEnum
 {
@@ -27,7 +26,6 @@ public enum HorizontalTextAlignmentEnum
 [ComImport]
 [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 [Guid("3A4B5B27-8B78-4584-83B5-6A088C6B87FF")]
-[TypeIdentifier]
 public interface DrawingNotes : IEnumerable
 {
     /// <summary>
@@ -50,12 +48,12 @@ public interface DrawingNotes : IEnumerable
         [return: MarshalAs(UnmanagedType.Interface)]
         get;
     }
+    LeaderNotes LeaderNotes { get; }
 }
 
 [ComImport]
 [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 [Guid("5C204B1E-BE7E-489A-A842-7A800A7CE348")]
-[TypeIdentifier]
 public interface GeneralNote
 {
     /// <summary>
@@ -92,7 +90,6 @@ public interface GeneralNote
 [ComImport]
 [DefaultMember("Type")]
 [Guid("29F0D467-C114-11D2-B77F-0060B0F159EF")]
-[TypeIdentifier]
 [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 public interface DrawingDocument
 {
@@ -112,12 +109,21 @@ public interface DrawingDocument
         [return: MarshalAs(UnmanagedType.Interface)]
         get;
     }
+    Sheets Sheets { get; }
+    TitleBlockDefinitions TitleBlockDefinitions { get; }
+    AttributeSets AttributeSets { get; }
+    AttributeManager AttributeManager { get; }
+    ReferenceKeyManager ReferenceKeyManager { get; }
+    PropertySets PropertySets { get; }
+    SelectSet SelectSet { get; }
+    void Update();
+    void Save();
+    void Close(bool SkipSave = false);
 }
 
 [ComImport]
 [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 [Guid("395CFC80-16C4-4289-A9F3-06E09E329D95")]
-[TypeIdentifier]
 public interface GeneralNotes : IEnumerable
 {
     [DispId(0)]
@@ -145,7 +151,6 @@ public interface GeneralNotes : IEnumerable
 /// </summary>
 [ComImport]
 [DefaultMember("Type")]
-[TypeIdentifier]
 [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 [Guid("70109AA1-63C1-11D2-B78B-0060B0EC020B")]
 public interface Document
@@ -157,5 +162,6 @@ public interface Document
         [MethodImpl(MethodImplOptions.InternalCall | MethodImplOptions.PreserveSig)]
         get;
     }
+    AttributeSets AttributeSets { get; }
 }
 }

@@ -40,7 +40,7 @@ System.Runtime.InteropServices.InterfaceTypeAttribute _
 (System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch), _
 System.Runtime.InteropServices.Guid("C343ED82-A129-11D3-B799-0060B0F159EF"), _
 System.Runtime.InteropServices.TypeIdentifierAttribute()> _
-Public Interface ApprenticeServer
+Public Interface ApprenticeServerComponent
   
     ''' <summary>
     ''' Open a document
