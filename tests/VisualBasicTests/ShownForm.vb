@@ -2,13 +2,15 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Shows a program's form as the program does, answers each message box that the form opens
-''' (a modal box would stop the test) and keeps the texts of those boxes in order.
+''' (a modal box would stop the test) and keeps the texts of those boxes in order. A file dialog
+''' is answered with FileToOpen.
 ''' </summary>
 Friend Class ShownForm
     Implements IDisposable
 
     Public ReadOnly Form As Form
     Public ReadOnly Messages As New List(Of String)
+    Public FileToOpen As String
     Private WithEvents m_closer As New Timer With {.Interval = 50}
 
     Public Sub New(form As Form)
@@ -30,6 +32,9 @@ Friend Class ShownForm
             If box.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
                 box.Close()
+            ElseIf box.GetType().Name = "DialogForm" Then
+                box.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileToOpen
+                box.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
             End If
         Next
     End Sub

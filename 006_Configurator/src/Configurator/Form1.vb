@@ -88,8 +88,8 @@ Public Class Form1
             Me.Refresh()
 
             ' Any earlier results folder for this configuration is deleted with all its contents,
-            ' so rerunning a file replaces its output. ResultsPath always ends in a backslash, so
-            ' this names a subfolder, e.g. Out\ plus A gives Out\A.
+            ' so rerunning a file replaces its output. ResultsPath always ends in a path separator,
+            ' so this names a subfolder, e.g. Out/ plus A gives Out/A.
             If IO.Directory.Exists(ResultsPath & Config.Name) Then
                 IO.Directory.Delete(ResultsPath & Config.Name, True)
             End If
@@ -126,7 +126,7 @@ Public Class Form1
             'Note that I am using a temporary pointer when assigning the primary pointer.  I do this to 
             'ensure that the primary point is properly destroyed and removed from the system.
             Dim TPartDoc As PartDocument = Nothing
-            TPartDoc = CType(InvApp.Documents.Open(ResultsPath & Config.Name & "\" & Config.Name & ".ipt", True), PartDocument)
+            TPartDoc = CType(InvApp.Documents.Open(ResultsPath & Config.Name & IO.Path.DirectorySeparatorChar & Config.Name & ".ipt", True), PartDocument)
             PartDoc = TPartDoc
             '7. Get the parameters collection for the open part.
             Parameters = PartDoc.ComponentDefinition.Parameters
@@ -161,7 +161,7 @@ Public Class Form1
 
             'Open the drawing.
             Dim TDrawDoc As DrawingDocument = Nothing
-            TDrawDoc = CType(InvApp.Documents.Open(ResultsPath & Config.Name & "\" & Config.Name & ".idw", True), DrawingDocument)
+            TDrawDoc = CType(InvApp.Documents.Open(ResultsPath & Config.Name & IO.Path.DirectorySeparatorChar & Config.Name & ".idw", True), DrawingDocument)
             DrawDoc = TDrawDoc
             DrawingSheet = Nothing
             'Activate each sheet of the drawing.
@@ -243,10 +243,10 @@ Public Class Form1
             Select Case Node.Name
                 Case "TemplatePath"
                     TemplatePath = Node.InnerText
-                    ' A trailing backslash is added so file names can be appended directly, e.g.
-                    ' Templates becomes Templates\. An empty element gives index -1 and throws an
+                    ' A trailing path separator is added so file names can be appended directly,
+                    ' e.g. Templates becomes Templates/. An empty element gives index -1 and throws an
                     ' exception this function does not catch.
-                    If TemplatePath(TemplatePath.Length - 1) <> "\" Then TemplatePath = TemplatePath & "\"
+                    If TemplatePath(TemplatePath.Length - 1) <> IO.Path.DirectorySeparatorChar Then TemplatePath = TemplatePath & IO.Path.DirectorySeparatorChar
                     If Not IO.Directory.Exists(TemplatePath) Then
                         MsgBox("The specified template path does not exist.")
                         Return False
@@ -264,7 +264,7 @@ Public Class Form1
 
                 Case "ResultsPath"
                     ResultsPath = Node.InnerText
-                    If ResultsPath(ResultsPath.Length - 1) <> "\" Then ResultsPath = ResultsPath & "\"
+                    If ResultsPath(ResultsPath.Length - 1) <> IO.Path.DirectorySeparatorChar Then ResultsPath = ResultsPath & IO.Path.DirectorySeparatorChar
                     ' The results folder itself must already exist; only the subfolders for each
                     ' configuration are created later.
                     If Not IO.Directory.Exists(ResultsPath) Then
