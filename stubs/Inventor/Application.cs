@@ -6,6 +6,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Runtime.InteropServices;
+using System.Xml.Linq;
 using Inventor;
 
 namespace InventorStandIn
@@ -23,7 +24,106 @@ namespace InventorStandIn
 
         public Documents Documents { get; private set; }
         public bool Visible { get; set; }
+        public bool ScreenUpdating { get; set; }
         public Document ActiveDocument { get { return Documents.Active; } }
+
+        public DocumentTypeEnum ActiveDocumentType
+        {
+            get
+            {
+                return ActiveDocument is DrawingDocument ? DocumentTypeEnum.kDrawingDocumentObject
+                    : ActiveDocument is AssemblyDocument ? DocumentTypeEnum.kAssemblyDocumentObject
+                    : DocumentTypeEnum.kPartDocumentObject;
+            }
+        }
+
+        public FileManager FileManager { get { return new FileManager(); } }
+        public TransientGeometry TransientGeometry { get { return new TransientGeometry(); } }
+        public TransientObjects TransientObjects { get { return new TransientObjects(); } }
+        public UserInterfaceManager UserInterfaceManager { get; } = new UserInterfaceManager();
+    }
+
+    public class UserInterfaceManager : InventorObject
+    {
+        public bool UserInteractionDisabled { get; set; }
+    }
+
+    /// <summary>The stand-in's templates lie in Templates beside it.</summary>
+    public class FileManager : InventorObject
+    {
+        public string GetTemplateFile(DocumentTypeEnum DocumentType)
+        {
+            if (DocumentType != DocumentTypeEnum.kDrawingDocumentObject) throw new ArgumentException("The stand-in has templates for drawings only.");
+            return Path.Combine(Path.GetDirectoryName(typeof(FileManager).Assembly.Location), "Templates", "Standard.idw");
+        }
+    }
+
+    public class TransientGeometry : InventorObject
+    {
+        public Point2d CreatePoint2d(double XCoord, double YCoord)
+        {
+            return new Point2d { X = XCoord, Y = YCoord };
+        }
+    }
+
+    public class Point2d : InventorObject
+    {
+        public double X { get; set; }
+        public double Y { get; set; }
+    }
+
+    public class Box2d : InventorObject
+    {
+        public Point2d MinPoint { get; set; }
+        public Point2d MaxPoint { get; set; }
+
+        internal static Box2d Of(XElement e)
+        {
+            return new Box2d
+            {
+                MinPoint = new Point2d { X = (double)e.Attribute("MinX"), Y = (double)e.Attribute("MinY") },
+                MaxPoint = new Point2d { X = (double)e.Attribute("MaxX"), Y = (double)e.Attribute("MaxY") }
+            };
+        }
+    }
+
+    /// <summary>A model point; the programs read X and Y only.</summary>
+    public class Point : Point2d { }
+
+    public class Box : InventorObject
+    {
+        public Point MinPoint { get; set; }
+        public Point MaxPoint { get; set; }
+    }
+
+    public class TransientObjects : InventorObject
+    {
+        public ObjectCollection CreateObjectCollection(object SeedCollection = null)
+        {
+            var collection = new ObjectCollection();
+            if (SeedCollection is Items) foreach (var item in (Items)SeedCollection) collection.List.Add(item);
+            return collection;
+        }
+
+        public Color CreateColor(int Red, int Green, int Blue)
+        {
+            return new Color { Red = Red, Green = Green, Blue = Blue };
+        }
+    }
+
+    public class Color : InventorObject
+    {
+        public int Red, Green, Blue;
+    }
+
+    public class ObjectsEnumerator : Items { }
+
+    public class ObjectCollection : ObjectsEnumerator
+    {
+        public void Add(object Entity)
+        {
+            List.Add(Entity);
+        }
     }
 
     /// <summary>A collection as the programs see one: Count, Item from 1, For Each.</summary>
@@ -51,6 +151,17 @@ namespace InventorStandIn
         {
             var document = Get(FullDocumentName);
             if (OpenVisible) active = document;
+            return document;
+        }
+
+        /// <summary>A new document from a template file; it has no file of its own until saved.</summary>
+        public Document Add(DocumentTypeEnum DocumentType, string TemplateFileName = "", bool CreateVisible = true)
+        {
+            var document = Document.Read(TemplateFileName);
+            document.FullFileName = null;
+            document.App = App;
+            Loaded.Add(document);
+            if (CreateVisible) active = document;
             return document;
         }
 

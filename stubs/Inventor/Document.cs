@@ -1,8 +1,12 @@
 // Stand-in for the Inventor application (a CAD system that can't be had here): documents are files
 // of its own plain XML; each object of a document is a view of one element, named as its class.
 using System;
+using System.Collections.Generic;
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Text;
+using System.Text.RegularExpressions;
 using System.Runtime.CompilerServices;
 using System.Xml.Linq;
 using Inventor;
@@ -40,6 +44,117 @@ namespace InventorStandIn
             get { return Text("Name"); }
             set { Set("Name", value); }
         }
+
+        public AttributeSets AttributeSets { get { return new AttributeSets { Owner = this }; } }
+
+        /// <summary>A new child element, with an Id unique in the document when asked for one.</summary>
+        internal XElement Add(string name, bool withId, params object[] content)
+        {
+            var element = new XElement(name, content);
+            if (withId) element.SetAttributeValue("Id", E.AncestorsAndSelf().Last().Descendants().Attributes("Id").Select(a => (int)a).DefaultIfEmpty(0).Max() + 1);
+            E.Add(element);
+            return element;
+        }
+
+        internal XElement ById(string id)
+        {
+            return E.AncestorsAndSelf().Last().Descendants().First(e => (string)e.Attribute("Id") == id);
+        }
+    }
+
+    public class AttributeSets : InventorObject
+    {
+        internal Node Owner;
+
+        public AttributeSet this[string AttributeSetName]
+        {
+            get { return Node.Of<AttributeSet>(Owner.E.Elements("AttributeSet").First(e => (string)e.Attribute("Name") == AttributeSetName)); }
+        }
+
+        public AttributeSet Add(string AttributeSetName)
+        {
+            return Node.Of<AttributeSet>(Owner.Add("AttributeSet", false, new XAttribute("Name", AttributeSetName)));
+        }
+
+        public bool NameIsUsed(string AttributeSetName)
+        {
+            return Owner.E.Elements("AttributeSet").Any(e => (string)e.Attribute("Name") == AttributeSetName);
+        }
+    }
+
+    public class AttributeSet : Node
+    {
+        public Attribute this[string AttributeName]
+        {
+            get { return Of<Attribute>(E.Elements("Attribute").First(e => (string)e.Attribute("Name") == AttributeName)); }
+        }
+
+        public Attribute Add(string AttributeName, ValueTypeEnum ValueType, object Value)
+        {
+            return Of<Attribute>(Add("Attribute", false, new XAttribute("Name", AttributeName), new XAttribute("ValueType", ValueType), new XAttribute("Value", Value)));
+        }
+
+        public bool NameIsUsed(string AttributeName)
+        {
+            return E.Elements("Attribute").Any(e => (string)e.Attribute("Name") == AttributeName);
+        }
+    }
+
+    /// <summary>A value kept as text and read back as its value type.</summary>
+    public class Attribute : Node
+    {
+        public object Value
+        {
+            get { return Text("ValueType") == ValueTypeEnum.kIntegerType.ToString() ? (object)(int)E.Attribute("Value") : Text("Value"); }
+            set { Set("Value", value); }
+        }
+    }
+
+    /// <summary>Finds the attributes, and the objects that carry them, anywhere in a document.</summary>
+    public class AttributeManager : InventorObject
+    {
+        internal Document Document;
+
+        IEnumerable<XElement> Attributes(string setName, Func<XElement, bool> match)
+        {
+            return Document.E.Descendants("AttributeSet").Where(s => (string)s.Attribute("Name") == setName).Elements("Attribute").Where(match);
+        }
+
+        /// <summary>Attributes of the set whose names match the pattern, where * stands for any text.</summary>
+        public AttributesEnumerator FindAttributes(string AttributeSetName, string AttributeName)
+        {
+            var pattern = new Regex("^" + Regex.Escape(AttributeName).Replace("\\*", ".*") + "$");
+            return new AttributesEnumerator { List = Attributes(AttributeSetName, a => pattern.IsMatch((string)a.Attribute("Name"))).Select(Node.Of).ToList() };
+        }
+
+        public ObjectCollection FindObjects(string AttributeSetName, string AttributeName, object AttributeValue)
+        {
+            var found = Attributes(AttributeSetName, a => (string)a.Attribute("Name") == AttributeName && (string)a.Attribute("Value") == Convert.ToString(AttributeValue, CultureInfo.InvariantCulture));
+            return new ObjectCollection { List = found.Select(a => Node.Of(a.Parent.Parent)).ToList() };
+        }
+    }
+
+    public class AttributesEnumerator : Items { }
+
+    /// <summary>A reference key is the Id of the object it names.</summary>
+    public class ReferenceKeyManager : InventorObject
+    {
+        internal Document Document;
+
+        public string KeyToString(byte[] ReferenceKey)
+        {
+            return Convert.ToBase64String(ReferenceKey);
+        }
+
+        public void StringToKey(string ReferenceKeyString, ref byte[] ReferenceKey)
+        {
+            ReferenceKey = Convert.FromBase64String(ReferenceKeyString);
+        }
+
+        public object BindKeyToObject(byte[] ReferenceKey, int KeyContext = 0)
+        {
+            return Node.Of(Document.ById(Encoding.UTF8.GetString(ReferenceKey)));
+        }
     }
 
     public abstract class Document : Node
@@ -62,6 +177,9 @@ namespace InventorStandIn
         }
 
         public virtual void Update() { }
+
+        public AttributeManager AttributeManager { get { return new AttributeManager { Document = this }; } }
+        public ReferenceKeyManager ReferenceKeyManager { get { return new ReferenceKeyManager { Document = this }; } }
 
         public void Save()
         {
@@ -109,6 +227,77 @@ namespace InventorStandIn
         {
             get { return Text("Expression"); }
             set { Set("Expression", value); }
+        }
+    }
+}
+
+namespace InventorStandIn
+{
+    /// <summary>Occurrences with a name and a range box (MinX, MinY, MaxX, MaxY) and an Id.</summary>
+    public class AssemblyDocument : Document
+    {
+        public AssemblyComponentDefinition ComponentDefinition { get { return new AssemblyComponentDefinition { Assembly = this }; } }
+
+        /// <summary>Brings the drawing views of this assembly up to date, which raises their events.</summary>
+        public override void Update()
+        {
+            foreach (var view in App.Documents.Loaded.SelectMany(d => d.E.Descendants("DrawingView")).Select(Of<DrawingView>).ToList())
+                if (view.Model == this) view.Update();
+        }
+    }
+
+    public class AssemblyComponentDefinition : InventorObject
+    {
+        internal AssemblyDocument Assembly;
+        public AssemblyDocument Document { get { return Assembly; } }
+
+        public ComponentOccurrences Occurrences
+        {
+            get { return new ComponentOccurrences { List = Assembly.E.Elements("ComponentOccurrence").Select(Node.Of).ToList() }; }
+        }
+
+        public Box RangeBox
+        {
+            get
+            {
+                var boxes = Occurrences.List.Cast<ComponentOccurrence>().Select(o => o.RangeBox).ToList();
+                return new Box
+                {
+                    MinPoint = new Point { X = boxes.Min(b => b.MinPoint.X), Y = boxes.Min(b => b.MinPoint.Y) },
+                    MaxPoint = new Point { X = boxes.Max(b => b.MaxPoint.X), Y = boxes.Max(b => b.MaxPoint.Y) }
+                };
+            }
+        }
+    }
+
+    public class ComponentOccurrences : Items { }
+
+    public class ComponentOccurrence : Node
+    {
+        public AssemblyComponentDefinition Parent { get { return ((AssemblyDocument)Document).ComponentDefinition; } }
+
+        public Box RangeBox
+        {
+            get
+            {
+                return new Box
+                {
+                    MinPoint = new Point { X = Number("MinX"), Y = Number("MinY") },
+                    MaxPoint = new Point { X = Number("MaxX"), Y = Number("MaxY") }
+                };
+            }
+        }
+
+        public void GetReferenceKey(ref byte[] ReferenceKey, int KeyContext = 0)
+        {
+            ReferenceKey = Encoding.UTF8.GetBytes(Text("Id"));
+        }
+
+        /// <summary>Moves the occurrence by X and Y, as a user dragging it does.</summary>
+        public void Move(double X, double Y)
+        {
+            foreach (var axis in new[] { "MinX", "MaxX" }) Set(axis, Number(axis) + X);
+            foreach (var axis in new[] { "MinY", "MaxY" }) Set(axis, Number(axis) + Y);
         }
     }
 }

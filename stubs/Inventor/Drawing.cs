@@ -1,6 +1,7 @@
 // Stand-in for the Inventor application (a CAD system that can't be had here): drawings, their
 // sheets and views.
 using System;
+using System.Collections.Generic;
 using System.Linq;
 using System.Security.Cryptography;
 using System.Text;
@@ -12,16 +13,79 @@ namespace InventorStandIn
     public class DrawingDocument : Document
     {
         public Sheets Sheets { get { return new Sheets { Drawing = this, List = E.Elements("Sheet").Select(Of).ToList() }; } }
+
+        public Sheet ActiveSheet
+        {
+            get { return Of<Sheet>(E.Elements("Sheet").FirstOrDefault(e => (string)e.Attribute("Name") == Text("ActiveSheet")) ?? E.Element("Sheet")); }
+        }
+
+        public TitleBlockDefinitions TitleBlockDefinitions { get { return new TitleBlockDefinitions { Drawing = this }; } }
     }
 
     public class Sheets : Items
     {
         internal DrawingDocument Drawing;
+
+        /// <summary>A new sheet, which becomes the active one. A C size sheet is 55.88 by 43.18 cm.</summary>
+        public Sheet Add(DrawingSheetSizeEnum SheetSize, PageOrientationTypeEnum Orientation, string SheetName)
+        {
+            var sheet = Node.Of<Sheet>(Drawing.Add("Sheet", false, new XAttribute("Name", SheetName), new XAttribute("Width", 55.88), new XAttribute("Height", 43.18)));
+            Drawing.Set("ActiveSheet", SheetName);
+            return sheet;
+        }
     }
+
+    public class TitleBlockDefinitions : InventorObject
+    {
+        internal DrawingDocument Drawing;
+
+        public TitleBlockDefinition this[string Name]
+        {
+            get { return Node.Of<TitleBlockDefinition>(Drawing.E.Elements("TitleBlockDefinition").First(e => (string)e.Attribute("Name") == Name)); }
+        }
+    }
+
+    /// <summary>The size (Width, Height) of the title blocks it makes.</summary>
+    public class TitleBlockDefinition : Node { }
+
+    /// <summary>A rectangle of the sheet (MinX, MinY, MaxX, MaxY).</summary>
+    public class Border : Node
+    {
+        public Box2d RangeBox { get { return Box2d.Of(E); } }
+    }
+
+    public class TitleBlock : Border { }
 
     public class Sheet : Node
     {
         public DrawingDocument Parent { get { return (DrawingDocument)Document; } }
+        public Border Border { get { return Of<Border>(E.Element("Border")); } }
+        public TitleBlock TitleBlock { get { return Of<TitleBlock>(E.Element("TitleBlock")); } }
+
+        /// <summary>A border 1 cm in from the sheet's edges.</summary>
+        public Border AddDefaultBorder()
+        {
+            return Of<Border>(Add("Border", false, Box(1, 1, Number("Width") - 1, Number("Height") - 1)));
+        }
+
+        /// <summary>A title block of the definition's size in the bottom right corner of the border.</summary>
+        public TitleBlock AddTitleBlock(TitleBlockDefinition TitleBlockDefinition)
+        {
+            var border = Border.RangeBox;
+            double right = border.MaxPoint.X, bottom = border.MinPoint.Y;
+            return Of<TitleBlock>(Add("TitleBlock", false, new XAttribute("Name", TitleBlockDefinition.Name),
+                Box(right - TitleBlockDefinition.Number("Width"), bottom, right, bottom + TitleBlockDefinition.Number("Height"))));
+        }
+
+        internal static XAttribute[] Box(double minX, double minY, double maxX, double maxY)
+        {
+            return new[] { new XAttribute("MinX", minX), new XAttribute("MinY", minY), new XAttribute("MaxX", maxX), new XAttribute("MaxY", maxY) };
+        }
+
+        public void Delete(bool RetainDependentViews = false)
+        {
+            E.Remove();
+        }
 
         public DrawingViews DrawingViews
         {
@@ -39,6 +103,20 @@ namespace InventorStandIn
     public class DrawingViews : Items
     {
         internal Sheet Sheet;
+
+        XElement AddView(string kind, string name, object model, Point2d position, double scale)
+        {
+            return Sheet.Add(kind, false, new XAttribute("Name", name), new XAttribute("File", ((Document)model).FullFileName),
+                new XAttribute("X", position.X), new XAttribute("Y", position.Y), new XAttribute("Scale", scale));
+        }
+
+        /// <summary>A view of the model at the given centre and scale, with one sketch to draw in.</summary>
+        public DrawingView AddAssociativeDraftView(object Model, Point2d Position, double Scale, string Name)
+        {
+            var view = AddView("DrawingView", Name, Model, Position, Scale);
+            view.Add(new XElement("DrawingSketch"));
+            return Node.Of<DrawingView>(view);
+        }
     }
 
     /// <summary>
@@ -56,15 +134,64 @@ namespace InventorStandIn
 
         public bool UpToDate { get { return Text("ModelState") == State(Model); } }
 
-        internal virtual void Update()
+        /// <summary>Brings the view up to date with a changed model, which raises its OnViewUpdate.</summary>
+        internal void Update()
         {
+            if (UpToDate) return;
             Set("ModelState", State(Model));
+            DrawingViewEvents.Raise();
         }
+
+        public Point2d Center
+        {
+            get { return new Point2d { X = Number("X"), Y = Number("Y") }; }
+            set
+            {
+                Set("X", value.X);
+                Set("Y", value.Y);
+            }
+        }
+
+        public DrawingSketches Sketches { get { return new DrawingSketches { View = this, List = E.Elements("DrawingSketch").Select(Of).ToList() }; } }
+        public ReferencedFileDescriptor ReferencedFile { get { return new ReferencedFileDescriptor { ReferencedDocument = Model }; } }
+
+        DrawingViewEvents events;
+        public DrawingViewEvents DrawingViewEvents { get { return events ?? (events = new DrawingViewEvents()); } }
 
         static string State(Document model)
         {
             var xml = Encoding.UTF8.GetBytes(model.E.ToString(SaveOptions.DisableFormatting));
             using (var md5 = MD5.Create()) return Convert.ToBase64String(md5.ComputeHash(xml));
+        }
+    }
+}
+
+namespace InventorStandIn
+{
+    public class ReferencedFileDescriptor : InventorObject
+    {
+        public Document ReferencedDocument { get; internal set; }
+    }
+
+    /// <summary>The handlers hooked to a view's OnViewUpdate.</summary>
+    public class DrawingViewEvents : InventorObject
+    {
+        readonly List<Delegate> handlers = new List<Delegate>();
+
+        public void add_OnViewUpdate(Delegate handler)
+        {
+            handlers.Add(handler);
+        }
+
+        public void remove_OnViewUpdate(Delegate handler)
+        {
+            handlers.Remove(handler);
+        }
+
+        internal void Raise()
+        {
+            foreach (var handler in handlers.ToList())
+                handler.DynamicInvoke(default(EventTimingEnum), null, default(CommandTypesEnum), default(HandlingCodeEnum));
         }
     }
 }
