@@ -41,6 +41,40 @@ namespace InventorStandIn
         public TransientGeometry TransientGeometry { get { return new TransientGeometry(); } }
         public TransientObjects TransientObjects { get { return new TransientObjects(); } }
         public UserInterfaceManager UserInterfaceManager { get; } = new UserInterfaceManager();
+        public CommandManager CommandManager { get { return new CommandManager { App = this }; } }
+        public TransactionManager TransactionManager { get { return new TransactionManager(); } }
+    }
+
+    /// <summary>
+    /// With no screen to pick on, Pick answers with the first object of the active document's
+    /// selection that passes the filter, and Nothing when none does, as when the user cancels.
+    /// </summary>
+    public class CommandManager : InventorObject
+    {
+        internal Application App;
+        static readonly Dictionary<SelectionFilterEnum, Type> filters = new Dictionary<SelectionFilterEnum, Type>
+        {
+            { SelectionFilterEnum.kDrawingBalloonFilter, typeof(Balloon) }
+        };
+
+        public object Pick(SelectionFilterEnum Filter, string PromptText)
+        {
+            return ((DrawingDocument)App.ActiveDocument).SelectSet.List.Cast<object>().FirstOrDefault(filters[Filter].IsInstanceOfType);
+        }
+    }
+
+    /// <summary>The stand-in keeps no undo history: a transaction only starts and ends.</summary>
+    public class TransactionManager : InventorObject
+    {
+        public Transaction StartTransaction(Document Document, string DisplayName)
+        {
+            return new Transaction();
+        }
+    }
+
+    public class Transaction : InventorObject
+    {
+        public void End() { }
     }
 
     public class UserInterfaceManager : InventorObject

@@ -241,7 +241,7 @@ namespace InventorStandIn
         /// <summary>Brings the drawing views of this assembly up to date, which raises their events.</summary>
         public override void Update()
         {
-            foreach (var view in App.Documents.Loaded.SelectMany(d => d.E.Descendants("DrawingView")).Select(Of<DrawingView>).ToList())
+            foreach (var view in App.Documents.Loaded.SelectMany(d => d.E.Descendants().Where(DrawingView.IsView)).Select(Of<DrawingView>).ToList())
                 if (view.Model == this) view.Update();
         }
     }

@@ -20,6 +20,61 @@ namespace InventorStandIn
         }
 
         public TitleBlockDefinitions TitleBlockDefinitions { get { return new TitleBlockDefinitions { Drawing = this }; } }
+        public PropertySets PropertySets { get { return new PropertySets { Drawing = this }; } }
+
+        /// <summary>The objects marked Selected, in the drawing's order.</summary>
+        public SelectSet SelectSet
+        {
+            get { return new SelectSet { List = E.Descendants().Where(e => (bool?)e.Attribute("Selected") == true).Select(Of).ToList() }; }
+        }
+
+        /// <summary>Brings every view of the drawing up to date with its model.</summary>
+        public override void Update()
+        {
+            foreach (var view in E.Descendants().Where(DrawingView.IsView).Select(Of<DrawingView>).ToList()) view.Update();
+        }
+    }
+
+    public class SelectSet : Items { }
+
+    public class PropertySets : InventorObject
+    {
+        internal DrawingDocument Drawing;
+
+        public PropertySet this[string Name]
+        {
+            get { return Node.Of<PropertySet>(Drawing.E.Elements("PropertySet").First(e => (string)e.Attribute("Name") == Name)); }
+        }
+    }
+
+    public class PropertySet : Node
+    {
+        public Property this[string Name]
+        {
+            get { return Of<Property>(E.Elements("Property").First(e => (string)e.Attribute("Name") == Name)); }
+        }
+
+        public Property Add(object PropertyValue, string Name)
+        {
+            var property = Of<Property>(Add("Property", false, new XAttribute("Name", Name)));
+            property.Value = PropertyValue;
+            return property;
+        }
+    }
+
+    /// <summary>A text (Value) or a date (Date), and it stays what was written last.</summary>
+    public class Property : Node
+    {
+        public object Value
+        {
+            get { return E.Attribute("Date") != null ? (object)(DateTime)E.Attribute("Date") : Text("Value"); }
+            set
+            {
+                Set("Date", null);
+                Set("Value", null);
+                Set(value is DateTime ? "Date" : "Value", value);
+            }
+        }
     }
 
     public class Sheets : Items
@@ -82,6 +137,13 @@ namespace InventorStandIn
             return new[] { new XAttribute("MinX", minX), new XAttribute("MinY", minY), new XAttribute("MaxX", maxX), new XAttribute("MaxY", maxY) };
         }
 
+        public Balloons Balloons { get { return new Balloons { List = E.Elements("Balloon").Select(Of).ToList() }; } }
+
+        public DrawingDimensions DrawingDimensions
+        {
+            get { return new DrawingDimensions { Sheet = this, List = E.Elements().Where(e => e.Name.LocalName.EndsWith("Dimension")).Select(Of).ToList() }; }
+        }
+
         public void Delete(bool RetainDependentViews = false)
         {
             E.Remove();
@@ -89,7 +151,7 @@ namespace InventorStandIn
 
         public DrawingViews DrawingViews
         {
-            get { return new DrawingViews { Sheet = this, List = E.Elements().Where(e => e.Name.LocalName.EndsWith("DrawingView")).Select(Of).ToList() }; }
+            get { return new DrawingViews { Sheet = this, List = E.Elements().Where(DrawingView.IsView).Select(Of).ToList() }; }
         }
 
         /// <summary>Activating a sheet brings its views up to date with their models.</summary>
@@ -125,7 +187,18 @@ namespace InventorStandIn
     /// </summary>
     public class DrawingView : Node
     {
+        internal static bool IsView(XElement e)
+        {
+            return e.Name.LocalName.EndsWith("DrawingView");
+        }
+
         public Sheet Parent { get { return Of<Sheet>(E.Parent); } }
+
+        // The view's box on the sheet is its centre (X, Y), Width and Height.
+        public double Left { get { return Number("X") - Width / 2; } }
+        public double Top { get { return Number("Y") + Height / 2; } }
+        public double Width { get { return Number("Width"); } }
+        public double Height { get { return Number("Height"); } }
 
         internal Document Model
         {
@@ -194,4 +267,66 @@ namespace InventorStandIn
                 handler.DynamicInvoke(default(EventTimingEnum), null, default(CommandTypesEnum), default(HandlingCodeEnum));
         }
     }
+}
+
+namespace InventorStandIn
+{
+    /// <summary>A balloon of a view (View names it) at X, Y, numbered Value.</summary>
+    public class Balloon : Node
+    {
+        public DrawingView ParentView
+        {
+            get { return Of<DrawingView>(E.Parent.Elements().First(e => DrawingView.IsView(e) && (string)e.Attribute("Name") == Text("View"))); }
+        }
+
+        public Point2d Position
+        {
+            get { return new Point2d { X = Number("X"), Y = Number("Y") }; }
+            set
+            {
+                Set("X", value.X);
+                Set("Y", value.Y);
+            }
+        }
+
+        public BalloonValueSets BalloonValueSets { get { return new BalloonValueSets { List = { new BalloonValueSet { Balloon = this } } }; } }
+    }
+
+    public class Balloons : Items { }
+    public class BalloonValueSets : Items { }
+
+    public class BalloonValueSet : InventorObject
+    {
+        internal Balloon Balloon;
+
+        public string Value
+        {
+            get { return Balloon.Text("Value"); }
+            set { Balloon.Set("Value", value); }
+        }
+    }
+
+    public class DrawingDimensions : Items
+    {
+        internal Sheet Sheet;
+    }
+
+    public class DrawingDimension : Node { }
+
+    /// <summary>A dimension between two ends (X1, Y1 and X2, Y2) whose text stands at TextX, TextY.</summary>
+    public class GeneralDimension : DrawingDimension
+    {
+        public Point2d TextOrigin { get { return new Point2d { X = Number("TextX"), Y = Number("TextY") }; } }
+
+        public void CenterText()
+        {
+            Set("TextX", (Number("X1") + Number("X2")) / 2);
+            Set("TextY", (Number("Y1") + Number("Y2")) / 2);
+        }
+    }
+
+    public class LinearGeneralDimension : GeneralDimension { }
+    public class AngularGeneralDimension : GeneralDimension { }
+    public class RadiusGeneralDimension : GeneralDimension { }
+    public class DiameterGeneralDimension : GeneralDimension { }
 }
