@@ -27,6 +27,12 @@ namespace InventorStandIn
         public bool ScreenUpdating { get; set; }
         public Document ActiveDocument { get { return Documents.Active; } }
 
+        /// <summary>Ends the application, as its user does: it no longer runs.</summary>
+        public void Quit()
+        {
+            RunningObjects.Leave(this);
+        }
+
         public DocumentTypeEnum ActiveDocumentType
         {
             get
@@ -199,10 +205,15 @@ namespace InventorStandIn
             return document;
         }
 
-        /// <summary>The open document of that file, or the file read in.</summary>
+        /// <summary>
+        /// The open document of that file, or the file read in. A file that does not exist is looked
+        /// for by name in the folder INVENTOR_STANDIN_SEARCH_PATH names, as a project's search path.
+        /// </summary>
         internal Document Get(string fileName)
         {
-            string path = Path.GetFullPath(fileName);
+            string path = Path.GetFullPath(fileName), folder = Environment.GetEnvironmentVariable("INVENTOR_STANDIN_SEARCH_PATH");
+            if (!File.Exists(path) && !string.IsNullOrEmpty(folder))
+                path = Path.GetFullPath(Path.Combine(folder, fileName.Substring(fileName.LastIndexOfAny(new[] { '\\', '/' }) + 1)));
             var document = Loaded.FirstOrDefault(d => d.FullFileName == path);
             if (document == null)
             {

@@ -181,6 +181,11 @@ namespace InventorStandIn
             running[progId] = obj;
         }
 
+        internal static void Leave(object obj)
+        {
+            foreach (var progId in running.Where(r => r.Value == obj).Select(r => r.Key).ToList()) running.Remove(progId);
+        }
+
         /// <summary>The running object's proxy, or null when none of that ProgId runs.</summary>
         public static object Get(string progId)
         {

@@ -39,6 +39,17 @@ namespace InventorStandIn
         internal string Text(string name) { return (string)E.Attribute(name); }
         internal void Set(string name, object value) { E.SetAttributeValue(name, value); }
 
+        /// <summary>Where the object stands (X, Y).</summary>
+        internal Point2d At
+        {
+            get { return new Point2d { X = Number("X"), Y = Number("Y") }; }
+            set
+            {
+                Set("X", value.X);
+                Set("Y", value.Y);
+            }
+        }
+
         public virtual string Name
         {
             get { return Text("Name"); }
@@ -220,6 +231,9 @@ namespace InventorStandIn
             }
         }
     }
+
+    /// <summary>A model edge of a Kind (Line, or Circle with its centre X, Y and Radius), tagged by attribute sets.</summary>
+    public class Edge : Node { }
 
     public class Parameter : Node
     {

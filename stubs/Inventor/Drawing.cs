@@ -2,6 +2,7 @@
 // sheets and views.
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Linq;
 using System.Security.Cryptography;
 using System.Text;
@@ -138,6 +139,12 @@ namespace InventorStandIn
         }
 
         public Balloons Balloons { get { return new Balloons { List = E.Elements("Balloon").Select(Of).ToList() }; } }
+        public DrawingNotes DrawingNotes { get { return new DrawingNotes { Sheet = this, List = E.Elements().Where(e => e.Name.LocalName.EndsWith("Note")).Select(Of).ToList() }; } }
+
+        public GeometryIntent CreateGeometryIntent(DrawingCurve Geometry, object Intent = null)
+        {
+            return new GeometryIntent { Curve = Geometry, Intent = Intent };
+        }
 
         public DrawingDimensions DrawingDimensions
         {
@@ -166,18 +173,50 @@ namespace InventorStandIn
     {
         internal Sheet Sheet;
 
-        XElement AddView(string kind, string name, object model, Point2d position, double scale)
+        XElement AddView(string kind, string name, string file, Point2d position, double scale, params object[] content)
         {
-            return Sheet.Add(kind, false, new XAttribute("Name", name), new XAttribute("File", ((Document)model).FullFileName),
-                new XAttribute("X", position.X), new XAttribute("Y", position.Y), new XAttribute("Scale", scale));
+            return Sheet.Add(kind, false, new XAttribute("Name", name ?? "VIEW" + (Count + 1)), new XAttribute("File", file),
+                new XAttribute("X", position.X), new XAttribute("Y", position.Y), new XAttribute("Scale", scale), content);
+        }
+
+        XElement AddView(string kind, DrawingView parent, Point2d position, DrawingViewStyleEnum style, params object[] content)
+        {
+            return AddView(kind, null, parent.Text("File"), position, parent.Number("Scale"), new XAttribute("Parent", parent.Name), new XAttribute("Style", style), content);
+        }
+
+        public DrawingView AddBaseView(object Model, Point2d Position, double Scale, ViewOrientationTypeEnum ViewOrientation, DrawingViewStyleEnum ViewStyle)
+        {
+            return Node.Of<DrawingView>(AddView("DrawingView", null, ((Document)Model).FullFileName, Position, Scale, new XAttribute("Orientation", ViewOrientation), new XAttribute("Style", ViewStyle)));
+        }
+
+        public DrawingView AddProjectedView(DrawingView ParentView, Point2d Position, DrawingViewStyleEnum ViewStyle = DrawingViewStyleEnum.kFromBaseDrawingViewStyle)
+        {
+            return Node.Of<DrawingView>(AddView("DrawingView", ParentView, Position, ViewStyle));
+        }
+
+        /// <summary>A section along the sketch's line (Sketch names it).</summary>
+        public SectionDrawingView AddSectionView(DrawingView ParentView, DrawingSketch SketchLine, Point2d Position, DrawingViewStyleEnum ViewStyle)
+        {
+            return Node.Of<SectionDrawingView>(AddView("SectionDrawingView", ParentView, Position, ViewStyle, new XAttribute("Sketch", SketchLine.Text("Id"))));
+        }
+
+        /// <summary>A detail, named by its label, of the parent view within a circular fence.</summary>
+        public DetailDrawingView AddDetailView(DrawingView ParentView, Point2d Position, DrawingViewStyleEnum ViewStyle, bool CircularFence, Point2d FenceCenter,
+            object FenceRadius, object FenceCorner = null, double Scale = 1, bool ShowLabel = true, string Label = null, bool ShowBoundary = true)
+        {
+            var view = AddView("DetailDrawingView", ParentView, Position, ViewStyle, new XAttribute("FenceX", FenceCenter.X), new XAttribute("FenceY", FenceCenter.Y), new XAttribute("FenceRadius", FenceRadius));
+            view.SetAttributeValue("Name", Label);
+            view.SetAttributeValue("Scale", Scale);
+            return Node.Of<DetailDrawingView>(view);
         }
 
         /// <summary>A view of the model at the given centre and scale, with one sketch to draw in.</summary>
         public DrawingView AddAssociativeDraftView(object Model, Point2d Position, double Scale, string Name)
         {
-            var view = AddView("DrawingView", Name, Model, Position, Scale);
-            view.Add(new XElement("DrawingSketch"));
-            return Node.Of<DrawingView>(view);
+            var view = AddView("DrawingView", Name, ((Document)Model).FullFileName, Position, Scale);
+            var draft = Node.Of<DrawingView>(view);
+            draft.Add("DrawingSketch", true);
+            return draft;
         }
     }
 
@@ -217,15 +256,17 @@ namespace InventorStandIn
 
         public Point2d Center
         {
-            get { return new Point2d { X = Number("X"), Y = Number("Y") }; }
-            set
-            {
-                Set("X", value.X);
-                Set("Y", value.Y);
-            }
+            get { return At; }
+            set { At = value; }
         }
 
         public DrawingSketches Sketches { get { return new DrawingSketches { View = this, List = E.Elements("DrawingSketch").Select(Of).ToList() }; } }
+
+        /// <summary>The drawing curves of a model edge: the stand-in's views show every edge once.</summary>
+        public DrawingCurvesEnumerator this[Edge ModelObject]
+        {
+            get { return new DrawingCurvesEnumerator { List = { new DrawingCurve { View = this, Edge = ModelObject } } }; }
+        }
         public ReferencedFileDescriptor ReferencedFile { get { return new ReferencedFileDescriptor { ReferencedDocument = Model }; } }
 
         DrawingViewEvents events;
@@ -241,6 +282,22 @@ namespace InventorStandIn
 
 namespace InventorStandIn
 {
+    public class SectionDrawingView : DrawingView { }
+    public class DetailDrawingView : DrawingView { }
+    public class DrawingCurvesEnumerator : Items { }
+
+    public class DrawingCurve : InventorObject
+    {
+        internal DrawingView View;
+        internal Edge Edge;
+
+        /// <summary>The curve as a drawing names it: view, then the edge's Id.</summary>
+        public override string ToString()
+        {
+            return View.Name + ":" + Edge.Text("Id");
+        }
+    }
+
     public class ReferencedFileDescriptor : InventorObject
     {
         public Document ReferencedDocument { get; internal set; }
@@ -281,12 +338,8 @@ namespace InventorStandIn
 
         public Point2d Position
         {
-            get { return new Point2d { X = Number("X"), Y = Number("Y") }; }
-            set
-            {
-                Set("X", value.X);
-                Set("Y", value.Y);
-            }
+            get { return At; }
+            set { At = value; }
         }
 
         public BalloonValueSets BalloonValueSets { get { return new BalloonValueSets { List = { new BalloonValueSet { Balloon = this } } }; } }
@@ -309,6 +362,107 @@ namespace InventorStandIn
     public class DrawingDimensions : Items
     {
         internal Sheet Sheet;
+        public GeneralDimensions GeneralDimensions { get { return new GeneralDimensions { Sheet = Sheet }; } }
+    }
+
+    /// <summary>Dimensions that keep their text origin, kind and the geometry they measure (Intents).</summary>
+    public class GeneralDimensions : InventorObject
+    {
+        internal Sheet Sheet;
+
+        GeneralDimension Add(string kind, Point2d textOrigin, params object[] content)
+        {
+            return Node.Of<GeneralDimension>(Sheet.Add(kind, false, new XAttribute("TextX", textOrigin.X), new XAttribute("TextY", textOrigin.Y), content));
+        }
+
+        public GeneralDimension AddLinear(Point2d TextOrigin, GeometryIntent IntentOne, object IntentTwo = null, DimensionTypeEnum DimensionType = DimensionTypeEnum.kHorizontalDimensionType)
+        {
+            return Add("LinearGeneralDimension", TextOrigin, new XAttribute("Type", DimensionType), new XAttribute("Intents", string.Join(" ", IntentOne, IntentTwo).Trim()));
+        }
+
+        public GeneralDimension AddRadius(Point2d TextOrigin, GeometryIntent Intent)
+        {
+            return Add("RadiusGeneralDimension", TextOrigin, new XAttribute("Intents", Intent));
+        }
+
+        public GeneralDimension AddDiameter(Point2d TextOrigin, GeometryIntent Intent)
+        {
+            return Add("DiameterGeneralDimension", TextOrigin, new XAttribute("Intents", Intent));
+        }
+    }
+
+    /// <summary>A drawing curve, or a point of it (a PointIntentEnum or a parameter along it).</summary>
+    public class GeometryIntent : InventorObject
+    {
+        internal DrawingCurve Curve;
+        internal object Intent;
+
+        public override string ToString()
+        {
+            return Curve + (Intent == null ? "" : "@" + Convert.ToString(Intent, CultureInfo.InvariantCulture));
+        }
+    }
+
+    public class DrawingNotes : Items
+    {
+        internal Sheet Sheet;
+        public GeneralNotes GeneralNotes { get { return new GeneralNotes { Sheet = Sheet }; } }
+        public LeaderNotes LeaderNotes { get { return new LeaderNotes { Sheet = Sheet }; } }
+    }
+
+    /// <summary>A text at X, Y with its justification.</summary>
+    public class TextItem : Node
+    {
+        public Point2d Origin
+        {
+            get { return At; }
+            set { At = value; }
+        }
+
+        public HorizontalTextAlignmentEnum HorizontalJustification
+        {
+            get { return (HorizontalTextAlignmentEnum)Enum.Parse(typeof(HorizontalTextAlignmentEnum), Text("HorizontalJustification")); }
+            set { Set("HorizontalJustification", value); }
+        }
+
+        public VerticalTextAlignmentEnum VerticalJustification
+        {
+            get { return (VerticalTextAlignmentEnum)Enum.Parse(typeof(VerticalTextAlignmentEnum), Text("VerticalJustification")); }
+            set { Set("VerticalJustification", value); }
+        }
+
+        public string FormattedText { get { return Text("FormattedText"); } }
+    }
+
+    public class GeneralNote : TextItem { }
+
+    public class GeneralNotes : InventorObject
+    {
+        internal Sheet Sheet;
+
+        public GeneralNote AddFitted(Point2d PlacementPoint, string FormattedText, object TextStyle = null)
+        {
+            var note = Node.Of<GeneralNote>(Sheet.Add("GeneralNote", false, new XAttribute("FormattedText", FormattedText)));
+            note.Origin = PlacementPoint;
+            return note;
+        }
+    }
+
+    /// <summary>A note whose leader runs through points (X,Y) and points of curves.</summary>
+    public class LeaderNote : TextItem
+    {
+        public string Leader { get { return Text("Leader"); } }
+    }
+
+    public class LeaderNotes : InventorObject
+    {
+        internal Sheet Sheet;
+
+        public LeaderNote Add(ObjectCollection Leader, string FormattedText)
+        {
+            var leader = Leader.List.Cast<object>().Select(p => p is Point2d ? string.Format(CultureInfo.InvariantCulture, "{0},{1}", ((Point2d)p).X, ((Point2d)p).Y) : p.ToString());
+            return Node.Of<LeaderNote>(Sheet.Add("LeaderNote", false, new XAttribute("FormattedText", FormattedText), new XAttribute("Leader", string.Join(" ", leader))));
+        }
     }
 
     public class DrawingDimension : Node { }

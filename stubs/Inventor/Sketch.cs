@@ -1,5 +1,6 @@
 // Stand-in for the Inventor application (a CAD system that can't be had here): the sketches of
 // drawing views. Lines name their end points by Id, so lines that share a point follow its moves.
+using System;
 using System.Linq;
 using System.Xml.Linq;
 using Inventor;
@@ -9,6 +10,11 @@ namespace InventorStandIn
     public class DrawingSketches : Items
     {
         internal DrawingView View;
+
+        public DrawingSketch Add()
+        {
+            return Node.Of<DrawingSketch>(View.Add("DrawingSketch", true));
+        }
     }
 
     public class DrawingSketch : Node
@@ -17,6 +23,20 @@ namespace InventorStandIn
         public Profiles Profiles { get { return new Profiles { Sketch = this }; } }
         public SketchFillRegions SketchFillRegions { get { return new SketchFillRegions { Sketch = this }; } }
         public TextBoxes TextBoxes { get { return new TextBoxes { Sketch = this }; } }
+        public GeometricConstraints GeometricConstraints { get { return new GeometricConstraints { Sketch = this }; } }
+
+        /// <summary>
+        /// The curve's edge in the sketch, at the view's scale: a circle keeps its centre as a point;
+        /// other edges come in as plain entities.
+        /// </summary>
+        public SketchEntity AddByProjectingEntity(DrawingCurve Entity)
+        {
+            var edge = Entity.Edge;
+            if (edge.Text("Kind") != "Circle") return Of<SketchEntity>(Add("SketchEntity", true, new XAttribute("Edge", edge.Text("Id"))));
+            double scale = Entity.View.Number("Scale");
+            var center = AddPoint(new Point2d { X = edge.Number("X") * scale, Y = edge.Number("Y") * scale });
+            return Of<SketchCircle>(Add("SketchCircle", true, new XAttribute("Edge", edge.Text("Id")), new XAttribute("Center", center.Text("Id")), new XAttribute("Radius", edge.Number("Radius") * scale)));
+        }
 
         // The stand-in's sketches take geometry in and out of edit alike.
         public void Edit() { }
@@ -37,9 +57,19 @@ namespace InventorStandIn
 
     public class SketchEntitiesEnumerator : Items { }
 
+    public class SketchCircle : SketchEntity
+    {
+        public SketchPoint CenterSketchPoint { get { return Of<SketchPoint>(ById(Text("Center"))); } }
+    }
+
     public class SketchLines : InventorObject
     {
         internal DrawingSketch Sketch;
+
+        public SketchLine AddByTwoPoints(Point2d StartPoint, Point2d EndPoint)
+        {
+            return Sketch.AddLine(Sketch.AddPoint(StartPoint), Sketch.AddPoint(EndPoint));
+        }
 
         /// <summary>Four lines round the rectangle of the two corners, each corner a point of two lines.</summary>
         public SketchEntitiesEnumerator AddAsTwoPointRectangle(Point2d PointOne, Point2d PointTwo)
@@ -59,14 +89,33 @@ namespace InventorStandIn
     public class SketchPoint : SketchEntity
     {
         public DrawingSketch Parent { get { return Of<DrawingSketch>(E.Parent); } }
-        public Point2d Geometry { get { return new Point2d { X = Number("X"), Y = Number("Y") }; } }
+        public Point2d Geometry { get { return At; } }
 
         public void MoveTo(Point2d Position)
         {
-            Set("X", Position.X);
-            Set("Y", Position.Y);
+            At = Position;
         }
     }
+
+    /// <summary>Two entities made to meet; the stand-in solves a line and a point by moving the line.</summary>
+    public class GeometricConstraints : InventorObject
+    {
+        internal DrawingSketch Sketch;
+
+        public CoincidentConstraint AddCoincident(SketchEntity EntityOne, SketchEntity EntityTwo)
+        {
+            var line = new[] { EntityOne, EntityTwo }.OfType<SketchLine>().FirstOrDefault();
+            var point = new[] { EntityOne, EntityTwo }.OfType<SketchPoint>().FirstOrDefault();
+            if (line == null || point == null) throw new NotSupportedException("The stand-in makes a line and a point coincident only.");
+            Point2d start = line.StartSketchPoint.At, end = line.EndSketchPoint.At, to = point.At;
+            double dx = to.X - (start.X + end.X) / 2, dy = to.Y - (start.Y + end.Y) / 2;
+            line.StartSketchPoint.At = new Point2d { X = start.X + dx, Y = start.Y + dy };
+            line.EndSketchPoint.At = new Point2d { X = end.X + dx, Y = end.Y + dy };
+            return Node.Of<CoincidentConstraint>(Sketch.Add("CoincidentConstraint", false, new XAttribute("One", EntityOne.Text("Id")), new XAttribute("Two", EntityTwo.Text("Id"))));
+        }
+    }
+
+    public class CoincidentConstraint : Node { }
 
     /// <summary>The closed region of the curves (their Ids).</summary>
     public class Profile : Node { }
@@ -106,34 +155,12 @@ namespace InventorStandIn
         }
     }
 
-    public class TextBox : SketchEntity
+    public class TextBox : TextItem
     {
         public string Text
         {
             get { return Text("Text"); }
             set { Set("Text", value); }
-        }
-
-        public Point2d Origin
-        {
-            get { return new Point2d { X = Number("X"), Y = Number("Y") }; }
-            set
-            {
-                Set("X", value.X);
-                Set("Y", value.Y);
-            }
-        }
-
-        public HorizontalTextAlignmentEnum HorizontalJustification
-        {
-            get { return (HorizontalTextAlignmentEnum)System.Enum.Parse(typeof(HorizontalTextAlignmentEnum), Text("HorizontalJustification")); }
-            set { Set("HorizontalJustification", value); }
-        }
-
-        public VerticalTextAlignmentEnum VerticalJustification
-        {
-            get { return (VerticalTextAlignmentEnum)System.Enum.Parse(typeof(VerticalTextAlignmentEnum), Text("VerticalJustification")); }
-            set { Set("VerticalJustification", value); }
         }
     }
 }

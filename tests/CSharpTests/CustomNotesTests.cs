@@ -1,24 +1,73 @@
+using System;
+using System.Collections;
 using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using System.Xml.Linq;
+using Microsoft.VisualBasic;
 using Xunit;
 
 namespace CSharpTests
 {
     public class CustomNotesTests
     {
+        readonly dynamic app = Interaction.CreateObject("Inventor.Application");
+        readonly XElement[] notes = XDocument.Load(Path.Combine(Path.GetDirectoryName(typeof(CustomNotes.Form1).Assembly.Location), "Notes.xml"))
+            .Root.Elements("Note").ToArray();
+
+        static dynamic Open(dynamic app, string name)
+        {
+            return app.Documents.Open(Path.Combine(AppContext.BaseDirectory, "Data", name));
+        }
+
         [Fact]
         public void LoadListsTheTitlesOfNotesXmlUnchecked()
         {
-            var titles = XDocument.Load(Path.Combine(Path.GetDirectoryName(typeof(CustomNotes.Form1).Assembly.Location), "Notes.xml"))
-                .Descendants("Title").Select(t => t.Value).ToArray();
             using (var shown = new ShownForm(new CustomNotes.Form1()))
             {
                 var list = shown.Control<CheckedListBox>("chkListNotes");
-                Assert.NotEmpty(titles);
-                Assert.Equal(titles, list.Items.Cast<string>());
+                Assert.NotEmpty(notes);
+                Assert.Equal(notes.Select(n => (string)n.Element("Title")), list.Items.Cast<string>());
                 Assert.Empty(list.CheckedItems);
+            }
+        }
+
+        [Fact]
+        public void PlaceAddsTheCheckedNotesAsOneNoteAtTheBordersTopLeft()
+        {
+            dynamic sheet = Open(app, "TitleBlock.idw").ActiveSheet;
+            using (var shown = new ShownForm(new CustomNotes.Form1()))
+            {
+                var list = shown.Control<CheckedListBox>("chkListNotes");
+                list.SetItemChecked(0, true);
+                list.SetItemChecked(2, true);
+                shown.Click("btnPlace");
+                shown.Control<CheckBox>("chkAddNumbers").Checked = false;
+                shown.Click("btnPlace");
+            }
+            string first = (string)notes[0].Element("FormattedText"), third = (string)notes[2].Element("FormattedText");
+            var placed = ((IEnumerable)sheet.DrawingNotes).Cast<dynamic>().ToList();
+            Assert.Equal(new[] { "1. " + first + "<Br/>2. " + third, first + "<Br/>" + third }, placed.Select(n => (string)n.FormattedText));
+            foreach (var note in placed)
+            {
+                Assert.Equal(1.5, (double)note.Origin.X, 9);
+                Assert.Equal(26.44, (double)note.Origin.Y, 9);
+                Assert.Equal("kAlignTextLeft kAlignTextUpper", note.HorizontalJustification + " " + note.VerticalJustification);
+            }
+        }
+
+        [Fact]
+        public void APartActiveGivesTheMessageAndNoNoteAndCancelCloses()
+        {
+            dynamic sheet = Open(app, "TitleBlock.idw").ActiveSheet;
+            Open(app, "Part.ipt");
+            using (var shown = new ShownForm(new CustomNotes.Form1()))
+            {
+                shown.Click("btnPlace");
+                Assert.Equal(new[] { "Inventor must be running and drawing document active." }, shown.Messages);
+                Assert.Equal(0, sheet.DrawingNotes.Count);
+                shown.Click("btnCancel");
+                Assert.False(shown.Form.Visible);
             }
         }
     }
