@@ -6,7 +6,6 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Runtime.InteropServices;
-using System.Xml.Linq;
 using Inventor;
 
 namespace InventorStandIn
@@ -116,15 +115,6 @@ namespace InventorStandIn
     {
         public Point2d MinPoint { get; set; }
         public Point2d MaxPoint { get; set; }
-
-        internal static Box2d Of(XElement e)
-        {
-            return new Box2d
-            {
-                MinPoint = new Point2d { X = (double)e.Attribute("MinX"), Y = (double)e.Attribute("MinY") },
-                MaxPoint = new Point2d { X = (double)e.Attribute("MaxX"), Y = (double)e.Attribute("MaxY") }
-            };
-        }
     }
 
     /// <summary>A model point; the programs read X and Y only.</summary>
@@ -134,6 +124,11 @@ namespace InventorStandIn
     {
         public Point MinPoint { get; set; }
         public Point MaxPoint { get; set; }
+
+        internal static Box Of(double minX, double minY, double maxX, double maxY)
+        {
+            return new Box { MinPoint = new Point { X = minX, Y = minY }, MaxPoint = new Point { X = maxX, Y = maxY } };
+        }
     }
 
     public class TransientObjects : InventorObject
@@ -197,11 +192,17 @@ namespace InventorStandIn
         /// <summary>A new document from a template file; it has no file of its own until saved.</summary>
         public Document Add(DocumentTypeEnum DocumentType, string TemplateFileName = "", bool CreateVisible = true)
         {
-            var document = Document.Read(TemplateFileName);
+            var document = Load(TemplateFileName);
             document.FullFileName = null;
+            if (CreateVisible) active = document;
+            return document;
+        }
+
+        Document Load(string path)
+        {
+            var document = Document.Read(path);
             document.App = App;
             Loaded.Add(document);
-            if (CreateVisible) active = document;
             return document;
         }
 
@@ -214,14 +215,7 @@ namespace InventorStandIn
             string path = Path.GetFullPath(fileName), folder = Environment.GetEnvironmentVariable("INVENTOR_STANDIN_SEARCH_PATH");
             if (!File.Exists(path) && !string.IsNullOrEmpty(folder))
                 path = Path.GetFullPath(Path.Combine(folder, fileName.Substring(fileName.LastIndexOfAny(new[] { '\\', '/' }) + 1)));
-            var document = Loaded.FirstOrDefault(d => d.FullFileName == path);
-            if (document == null)
-            {
-                document = Document.Read(path);
-                document.App = App;
-                Loaded.Add(document);
-            }
-            return document;
+            return Loaded.FirstOrDefault(d => d.FullFileName == path) ?? Load(path);
         }
     }
 }

@@ -34,7 +34,8 @@ namespace InventorStandIn
             return (T)Of(element);
         }
 
-        internal Document Document { get { return Of<Document>(E.AncestorsAndSelf().Last()); } }
+        internal XElement Root { get { return E.AncestorsAndSelf().Last(); } }
+        internal Document Document { get { return Of<Document>(Root); } }
         internal double Number(string name) { return (double)E.Attribute(name); }
         internal string Text(string name) { return (string)E.Attribute(name); }
         internal void Set(string name, object value) { E.SetAttributeValue(name, value); }
@@ -50,7 +51,7 @@ namespace InventorStandIn
             }
         }
 
-        public virtual string Name
+        public string Name
         {
             get { return Text("Name"); }
             set { Set("Name", value); }
@@ -62,14 +63,20 @@ namespace InventorStandIn
         internal XElement Add(string name, bool withId, params object[] content)
         {
             var element = new XElement(name, content);
-            if (withId) element.SetAttributeValue("Id", E.AncestorsAndSelf().Last().Descendants().Attributes("Id").Select(a => (int)a).DefaultIfEmpty(0).Max() + 1);
+            if (withId) element.SetAttributeValue("Id", Root.Descendants().Attributes("Id").Select(a => (int)a).DefaultIfEmpty(0).Max() + 1);
             E.Add(element);
             return element;
         }
 
+        /// <summary>The child elements of that kind and name.</summary>
+        internal IEnumerable<XElement> Named(string element, string name)
+        {
+            return E.Elements(element).Where(e => (string)e.Attribute("Name") == name);
+        }
+
         internal XElement ById(string id)
         {
-            return E.AncestorsAndSelf().Last().Descendants().First(e => (string)e.Attribute("Id") == id);
+            return Root.Descendants().First(e => (string)e.Attribute("Id") == id);
         }
     }
 
@@ -79,7 +86,7 @@ namespace InventorStandIn
 
         public AttributeSet this[string AttributeSetName]
         {
-            get { return Node.Of<AttributeSet>(Owner.E.Elements("AttributeSet").First(e => (string)e.Attribute("Name") == AttributeSetName)); }
+            get { return Node.Of<AttributeSet>(Owner.Named("AttributeSet", AttributeSetName).First()); }
         }
 
         public AttributeSet Add(string AttributeSetName)
@@ -89,7 +96,7 @@ namespace InventorStandIn
 
         public bool NameIsUsed(string AttributeSetName)
         {
-            return Owner.E.Elements("AttributeSet").Any(e => (string)e.Attribute("Name") == AttributeSetName);
+            return Owner.Named("AttributeSet", AttributeSetName).Any();
         }
     }
 
@@ -97,7 +104,7 @@ namespace InventorStandIn
     {
         public Attribute this[string AttributeName]
         {
-            get { return Of<Attribute>(E.Elements("Attribute").First(e => (string)e.Attribute("Name") == AttributeName)); }
+            get { return Of<Attribute>(Named("Attribute", AttributeName).First()); }
         }
 
         public Attribute Add(string AttributeName, ValueTypeEnum ValueType, object Value)
@@ -107,7 +114,7 @@ namespace InventorStandIn
 
         public bool NameIsUsed(string AttributeName)
         {
-            return E.Elements("Attribute").Any(e => (string)e.Attribute("Name") == AttributeName);
+            return Named("Attribute", AttributeName).Any();
         }
     }
 
@@ -223,12 +230,7 @@ namespace InventorStandIn
 
         public Parameter this[string Name]
         {
-            get
-            {
-                var parameter = Part.E.Elements("Parameter").FirstOrDefault(e => (string)e.Attribute("Name") == Name);
-                if (parameter == null) throw new ArgumentException("The part has no parameter " + Name + ".");
-                return Node.Of<Parameter>(parameter);
-            }
+            get { return Node.Of<Parameter>(Part.Named("Parameter", Name).First()); }
         }
     }
 
@@ -243,10 +245,7 @@ namespace InventorStandIn
             set { Set("Expression", value); }
         }
     }
-}
 
-namespace InventorStandIn
-{
     /// <summary>Occurrences with a name and a range box (MinX, MinY, MaxX, MaxY) and an Id.</summary>
     public class AssemblyDocument : Document
     {
@@ -275,11 +274,7 @@ namespace InventorStandIn
             get
             {
                 var boxes = Occurrences.List.Cast<ComponentOccurrence>().Select(o => o.RangeBox).ToList();
-                return new Box
-                {
-                    MinPoint = new Point { X = boxes.Min(b => b.MinPoint.X), Y = boxes.Min(b => b.MinPoint.Y) },
-                    MaxPoint = new Point { X = boxes.Max(b => b.MaxPoint.X), Y = boxes.Max(b => b.MaxPoint.Y) }
-                };
+                return Box.Of(boxes.Min(b => b.MinPoint.X), boxes.Min(b => b.MinPoint.Y), boxes.Max(b => b.MaxPoint.X), boxes.Max(b => b.MaxPoint.Y));
             }
         }
     }
@@ -292,14 +287,7 @@ namespace InventorStandIn
 
         public Box RangeBox
         {
-            get
-            {
-                return new Box
-                {
-                    MinPoint = new Point { X = Number("MinX"), Y = Number("MinY") },
-                    MaxPoint = new Point { X = Number("MaxX"), Y = Number("MaxY") }
-                };
-            }
+            get { return Box.Of(Number("MinX"), Number("MinY"), Number("MaxX"), Number("MaxY")); }
         }
 
         public void GetReferenceKey(ref byte[] ReferenceKey, int KeyContext = 0)

@@ -17,7 +17,7 @@ namespace InventorStandIn
 
         public Sheet ActiveSheet
         {
-            get { return Of<Sheet>(E.Elements("Sheet").FirstOrDefault(e => (string)e.Attribute("Name") == Text("ActiveSheet")) ?? E.Element("Sheet")); }
+            get { return Of<Sheet>(Named("Sheet", Text("ActiveSheet")).FirstOrDefault() ?? E.Element("Sheet")); }
         }
 
         public TitleBlockDefinitions TitleBlockDefinitions { get { return new TitleBlockDefinitions { Drawing = this }; } }
@@ -44,7 +44,7 @@ namespace InventorStandIn
 
         public PropertySet this[string Name]
         {
-            get { return Node.Of<PropertySet>(Drawing.E.Elements("PropertySet").First(e => (string)e.Attribute("Name") == Name)); }
+            get { return Node.Of<PropertySet>(Drawing.Named("PropertySet", Name).First()); }
         }
     }
 
@@ -52,7 +52,7 @@ namespace InventorStandIn
     {
         public Property this[string Name]
         {
-            get { return Of<Property>(E.Elements("Property").First(e => (string)e.Attribute("Name") == Name)); }
+            get { return Of<Property>(Named("Property", Name).First()); }
         }
 
         public Property Add(object PropertyValue, string Name)
@@ -82,10 +82,19 @@ namespace InventorStandIn
     {
         internal DrawingDocument Drawing;
 
-        /// <summary>A new sheet, which becomes the active one. A C size sheet is 55.88 by 43.18 cm.</summary>
+        // The long and the short side of each sheet size, in cm.
+        static readonly Dictionary<DrawingSheetSizeEnum, double[]> sizes = new Dictionary<DrawingSheetSizeEnum, double[]>
+        {
+            { DrawingSheetSizeEnum.kCDrawingSheetSize, new[] { 55.88, 43.18 } }
+        };
+
+        /// <summary>A new sheet of that size and orientation, which becomes the active one.</summary>
         public Sheet Add(DrawingSheetSizeEnum SheetSize, PageOrientationTypeEnum Orientation, string SheetName)
         {
-            var sheet = Node.Of<Sheet>(Drawing.Add("Sheet", false, new XAttribute("Name", SheetName), new XAttribute("Width", 55.88), new XAttribute("Height", 43.18)));
+            double[] size = sizes[SheetSize];
+            bool landscape = Orientation == PageOrientationTypeEnum.kLandscapePageOrientation;
+            var sheet = Node.Of<Sheet>(Drawing.Add("Sheet", false, new XAttribute("Name", SheetName),
+                new XAttribute("Width", landscape ? size[0] : size[1]), new XAttribute("Height", landscape ? size[1] : size[0])));
             Drawing.Set("ActiveSheet", SheetName);
             return sheet;
         }
@@ -97,7 +106,7 @@ namespace InventorStandIn
 
         public TitleBlockDefinition this[string Name]
         {
-            get { return Node.Of<TitleBlockDefinition>(Drawing.E.Elements("TitleBlockDefinition").First(e => (string)e.Attribute("Name") == Name)); }
+            get { return Node.Of<TitleBlockDefinition>(Drawing.Named("TitleBlockDefinition", Name).First()); }
         }
     }
 
@@ -107,7 +116,17 @@ namespace InventorStandIn
     /// <summary>A rectangle of the sheet (MinX, MinY, MaxX, MaxY).</summary>
     public class Border : Node
     {
-        public Box2d RangeBox { get { return Box2d.Of(E); } }
+        public Box2d RangeBox
+        {
+            get
+            {
+                return new Box2d
+                {
+                    MinPoint = new Point2d { X = Number("MinX"), Y = Number("MinY") },
+                    MaxPoint = new Point2d { X = Number("MaxX"), Y = Number("MaxY") }
+                };
+            }
+        }
     }
 
     public class TitleBlock : Border { }
@@ -164,7 +183,7 @@ namespace InventorStandIn
         /// <summary>Activating a sheet brings its views up to date with their models.</summary>
         public void Activate()
         {
-            Parent.E.SetAttributeValue("ActiveSheet", Name);
+            Parent.Set("ActiveSheet", Name);
             foreach (DrawingView view in DrawingViews) view.Update();
         }
     }
@@ -267,6 +286,7 @@ namespace InventorStandIn
         {
             get { return new DrawingCurvesEnumerator { List = { new DrawingCurve { View = this, Edge = ModelObject } } }; }
         }
+
         public ReferencedFileDescriptor ReferencedFile { get { return new ReferencedFileDescriptor { ReferencedDocument = Model }; } }
 
         DrawingViewEvents events;
@@ -278,10 +298,7 @@ namespace InventorStandIn
             using (var md5 = MD5.Create()) return Convert.ToBase64String(md5.ComputeHash(xml));
         }
     }
-}
 
-namespace InventorStandIn
-{
     public class SectionDrawingView : DrawingView { }
     public class DetailDrawingView : DrawingView { }
     public class DrawingCurvesEnumerator : Items { }
@@ -324,10 +341,7 @@ namespace InventorStandIn
                 handler.DynamicInvoke(default(EventTimingEnum), null, default(CommandTypesEnum), default(HandlingCodeEnum));
         }
     }
-}
 
-namespace InventorStandIn
-{
     /// <summary>A balloon of a view (View names it) at X, Y, numbered Value.</summary>
     public class Balloon : Node
     {
@@ -467,7 +481,7 @@ namespace InventorStandIn
 
     public class DrawingDimension : Node { }
 
-    /// <summary>A dimension between two ends (X1, Y1 and X2, Y2) whose text stands at TextX, TextY.</summary>
+    /// <summary>A dimension whose text stands at TextX, TextY; one between two ends (X1, Y1 and X2, Y2) can centre it.</summary>
     public class GeneralDimension : DrawingDimension
     {
         public Point2d TextOrigin { get { return new Point2d { X = Number("TextX"), Y = Number("TextY") }; } }

@@ -4,7 +4,11 @@ Public Class SimpleLayoutTests
     ReadOnly m_app As Object = CreateObject("Inventor.Application")
     ReadOnly m_assembly As Object = m_app.Documents.Open(Path.Combine(AppContext.BaseDirectory, "Data", "Layout.iam"))
 
-    ''' <summary>Layout cell n as drawn: its rectangle's corners, then its text and where the text stands.</summary>
+    ''' <summary>The three layout cells as drawn: each rectangle's corners, then its text and where the text stands.</summary>
+    Private Shared Function Cells(drawing As Object) As String()
+        Return {Cell(drawing, 0), Cell(drawing, 1), Cell(drawing, 2)}
+    End Function
+
     Private Shared Function Cell(drawing As Object, n As Integer) As String
         Dim xs As New List(Of Double), ys As New List(Of Double)
         For Each line In drawing.AttributeManager.FindObjects("gartalinLayout", "Cell_Line", n)
@@ -35,9 +39,7 @@ Public Class SimpleLayoutTests
         Assert.Equal((border.MaxPoint.Y + titleBlock.MaxPoint.Y) / 2, sheet.DrawingViews.Item(1).Center.Y)
 
         Assert.Equal(2, drawing.AttributeSets.Item("gartalinLayout").Item("MaxCount").Value)
-        Assert.Equal("0 0 40 20 Press:1 20 10", Cell(drawing, 0))
-        Assert.Equal("50 5 120 15 Conveyor:1 85 10", Cell(drawing, 1))
-        Assert.Equal("20 30 36 46 Robot:1 28 38", Cell(drawing, 2))
+        Assert.Equal({"0 0 40 20 Press:1 20 10", "50 5 120 15 Conveyor:1 85 10", "20 30 36 46 Robot:1 28 38"}, Cells(drawing))
         Assert.EndsWith("||0.000000;0.0000;40.0000;20.0000||Press:1", CellData(drawing, 0))
     End Sub
 
@@ -50,9 +52,7 @@ Public Class SimpleLayoutTests
             shown.Click("btnDoUpdate")
         End Using
         Dim drawing = m_app.ActiveDocument
-        Assert.Equal("10 5 50 25 Press:1 30 15", Cell(drawing, 0))
-        Assert.Equal("50 5 120 15 Belt:1 85 10", Cell(drawing, 1))
-        Assert.Equal("20 30 36 46 Robot:1 28 38", Cell(drawing, 2))
+        Assert.Equal({"10 5 50 25 Press:1 30 15", "50 5 120 15 Belt:1 85 10", "20 30 36 46 Robot:1 28 38"}, Cells(drawing))
         Assert.EndsWith("||10.000000;5.0000;50.0000;25.0000||Press:1", CellData(drawing, 0))
         Assert.EndsWith("||Belt:1", CellData(drawing, 1))
     End Sub
