@@ -28,12 +28,14 @@ Public Class ConfiguratorTests
     End Function
 
     <Fact>
-    Public Sub BrowsePutsTheChosenFilesPathIntoTheBox()
+    Public Sub BrowsePutsTheChosenFilesPathIntoTheBoxAndCancelCloses()
         Dim fileName As String = Path.Combine(m_folder, "Chosen.xml")
         File.WriteAllText(fileName, Xml(""))
         Using shown As New ShownForm(New Configurator.Form1()) With {.FileToOpen = fileName}
             shown.Click("btnBrowse")
             Assert.Equal(fileName, shown.Control(Of TextBox)("txtFilename").Text)
+            shown.Click("btnCancel")
+            Assert.False(shown.Form.Visible)
         End Using
     End Sub
 
