@@ -43,7 +43,7 @@ namespace InventorStandIn
 
         internal string Resolve(string reference)
         {
-            return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(FullFileName), reference));
+            return Document.Resolve(FullFileName, reference);
         }
 
         public void Close() { }

@@ -6,6 +6,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Runtime.CompilerServices;
 using System.Runtime.Remoting;
 using System.Runtime.Remoting.Activation;
 using System.Runtime.Remoting.Messaging;
@@ -25,13 +26,12 @@ namespace InventorStandIn
     /// </summary>
     public sealed class DispatchProxy : RealProxy, IRemotingTypeInfo
     {
-        static readonly Dictionary<object, DispatchProxy> proxies = new Dictionary<object, DispatchProxy>();
+        static readonly ConditionalWeakTable<object, DispatchProxy> proxies = new ConditionalWeakTable<object, DispatchProxy>();
         readonly object target;
 
         DispatchProxy(object target) : base(target.GetType())
         {
             this.target = target;
-            proxies[target] = this;
         }
 
         /// <summary>The one proxy of a stand-in object; other values pass unchanged.</summary>
@@ -40,9 +40,7 @@ namespace InventorStandIn
             if (value is IEnumerator items) return Enumerate(items);
             if (!(value is MarshalByRefObject) || value.GetType().Assembly != typeof(DispatchProxy).Assembly
                 || RemotingServices.IsTransparentProxy(value)) return value;
-            DispatchProxy proxy;
-            if (!proxies.TryGetValue(value, out proxy)) proxy = new DispatchProxy(value);
-            return proxy.GetTransparentProxy();
+            return proxies.GetValue(value, v => new DispatchProxy(v)).GetTransparentProxy();
         }
 
         static IEnumerator Enumerate(IEnumerator items)
@@ -61,7 +59,9 @@ namespace InventorStandIn
         internal static MarshalByRefObject Construct(Type type)
         {
             var target = FormatterServices.GetUninitializedObject(type);
-            return (MarshalByRefObject)new DispatchProxy(target).GetTransparentProxy();
+            var proxy = new DispatchProxy(target);
+            proxies.Add(target, proxy);
+            return (MarshalByRefObject)proxy.GetTransparentProxy();
         }
 
         public string TypeName { get; set; }

@@ -191,7 +191,12 @@ namespace InventorStandIn
         /// <summary>The file that a reference of this document names, which is relative to its folder.</summary>
         internal string Resolve(string reference)
         {
-            return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(FullFileName) ?? "", reference));
+            return Resolve(FullFileName, reference);
+        }
+
+        internal static string Resolve(string documentFile, string reference)
+        {
+            return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(documentFile) ?? "", reference));
         }
 
         public virtual void Update() { }
