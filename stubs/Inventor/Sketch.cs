@@ -157,7 +157,7 @@ namespace InventorStandIn
 
     public class TextBox : TextItem
     {
-        public string Text
+        public new string Text
         {
             get { return Text("Text"); }
             set { Set("Text", value); }
