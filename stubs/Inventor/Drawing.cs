@@ -268,8 +268,9 @@ namespace InventorStandIn
         /// <summary>Brings the view up to date with a changed model, which raises its OnViewUpdate.</summary>
         internal void Update()
         {
-            if (UpToDate) return;
-            Set("ModelState", State(Model));
+            string state = State(Model);
+            if (Text("ModelState") == state) return;
+            Set("ModelState", state);
             DrawingViewEvents.Raise();
         }
 
