@@ -271,7 +271,7 @@ namespace AutoDrawing
 			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 15), invSheet.CreateGeometryIntent(invLinearCurve), invSheet.CreateGeometryIntent(invLinearCurve2), DimensionTypeEnum.kVerticalDimensionType);
 			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(12, 7), invSheet.CreateGeometryIntent(invLinearCurve3), invSheet.CreateGeometryIntent(invLinearCurve4), DimensionTypeEnum.kHorizontalDimensionType);
 			invDimension = (GeneralDimension)invDimensions.AddRadius(invTransGeom.CreatePoint2d(19, 22), invSheet.CreateGeometryIntent(invRadCurve));
-			invDimension = (GeneralDimension)invDimensions.AddDiameter(invTransGeom.CreatePoint2d(5, 9), invSheet.CreateGeometryIntent(invLinearCurve5));
+			invDimension = (GeneralDimension)invDimensions.AddDiameter(invTransGeom.CreatePoint2d(5, 9), invSheet.CreateGeometryIntent(invDiaCurve));
 			// Start-point intents measure between curve endpoints rather than between whole lines.
 			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 32.5), invSheet.CreateGeometryIntent(invVertCurve, PointIntentEnum.kStartPointIntent), invSheet.CreateGeometryIntent(invVertCurve3, PointIntentEnum.kStartPointIntent), DimensionTypeEnum.kVerticalDimensionType);
 			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 30), invSheet.CreateGeometryIntent(invVertCurve, PointIntentEnum.kStartPointIntent), invSheet.CreateGeometryIntent(invVertCurve2), DimensionTypeEnum.kVerticalDimensionType);

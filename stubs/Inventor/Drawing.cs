@@ -397,12 +397,19 @@ namespace InventorStandIn
 
         public GeneralDimension AddRadius(Point2d TextOrigin, GeometryIntent Intent)
         {
-            return Add("RadiusGeneralDimension", TextOrigin, new XAttribute("Intents", Intent));
+            return Add("RadiusGeneralDimension", TextOrigin, new XAttribute("Intents", Circular(Intent)));
         }
 
         public GeneralDimension AddDiameter(Point2d TextOrigin, GeometryIntent Intent)
         {
-            return Add("DiameterGeneralDimension", TextOrigin, new XAttribute("Intents", Intent));
+            return Add("DiameterGeneralDimension", TextOrigin, new XAttribute("Intents", Circular(Intent)));
+        }
+
+        /// <summary>A radius or diameter measures a circle: on any other curve the call fails.</summary>
+        static GeometryIntent Circular(GeometryIntent intent)
+        {
+            if (intent.Curve.Edge.Text("Kind") != "Circle") throw new ArgumentException("The curve " + intent.Curve + " is not circular.");
+            return intent;
         }
     }
 
