@@ -48,9 +48,10 @@ Public Class BalloonsTests
     End Sub
 
     <Fact>
-    Public Sub AlignWantsTwoSelectedBalloonsAndCancelCloses()
+    Public Sub RenumberWithNoBalloonPickedDoesNothingAlignWantsTwoSelectedBalloonsAndCancelCloses()
         m_app.Documents.Open(Path.Combine(AppContext.BaseDirectory, "Data", "TitleBlock.idw"))
         Using shown As New ShownForm(New RenumberBalloons.Form1())
+            shown.Click("brnRenumber")
             shown.Click("btnAlign")
             Assert.Equal({"There must be at least 2 balloons selected."}, shown.Messages)
             shown.Click("btnCancel")

@@ -30,6 +30,7 @@ Public Class Form1
             Dim oDrawDoc As DrawingDocument = m_InvApp.ActiveDocument
         Catch ex As Exception
             MsgBox("Inventor must be running with a drawing document active.")
+            Me.Close()
         End Try
 
     End Sub
@@ -69,6 +70,8 @@ Public Class Form1
         Dim oDrawDoc As DrawingDocument = m_InvApp.ActiveDocument
 
         Dim oStartBalloon As Inventor.Balloon = m_InvApp.CommandManager.Pick(SelectionFilterEnum.kDrawingBalloonFilter, "Select the startring balloon.")
+        ' Pick returns Nothing when the user cancels it, and then no balloon is renumbered.
+        If oStartBalloon Is Nothing Then Exit Sub
 
         Dim oDrawingView As DrawingView = oStartBalloon.ParentView
 
