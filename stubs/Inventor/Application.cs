@@ -68,7 +68,7 @@ namespace InventorStandIn
         }
     }
 
-    /// <summary>The stand-in keeps no undo history: a transaction only starts and ends.</summary>
+    /// <summary>The stand-in keeps no undo history: a transaction only starts, and ends or aborts.</summary>
     public class TransactionManager : InventorObject
     {
         public Transaction StartTransaction(Document Document, string DisplayName)
@@ -80,6 +80,7 @@ namespace InventorStandIn
     public class Transaction : InventorObject
     {
         public void End() { }
+        public void Abort() { }
     }
 
     public class UserInterfaceManager : InventorObject

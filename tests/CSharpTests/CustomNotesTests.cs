@@ -57,15 +57,18 @@ namespace CSharpTests
         }
 
         [Fact]
-        public void APartActiveGivesTheMessageAndNoNoteAndCancelCloses()
+        public void APartActiveOrASheetWithNoBorderGivesTheMessageAndNoNoteAndCancelCloses()
         {
             dynamic sheet = Open(app, "TitleBlock.idw").ActiveSheet;
             Open(app, "Part.ipt");
             using (var shown = new ShownForm(new CustomNotes.Form1()))
             {
                 shown.Click("btnPlace");
-                Assert.Equal(new[] { "Inventor must be running and drawing document active." }, shown.Messages);
-                Assert.Equal(0, sheet.DrawingNotes.Count);
+                dynamic noBorder = Open(app, "Balloons.idw").ActiveSheet;
+                shown.Click("btnPlace");
+                Assert.Equal("Inventor must be running and drawing document active.", shown.Messages[0]);
+                Assert.StartsWith("The notes could not be placed: ", shown.Messages[1]);
+                Assert.Equal(0, sheet.DrawingNotes.Count + noBorder.DrawingNotes.Count);
                 shown.Click("btnCancel");
                 Assert.False(shown.Form.Visible);
             }

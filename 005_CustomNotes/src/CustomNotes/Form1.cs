@@ -133,18 +133,27 @@ public partial class Form1 : System.Windows.Forms.Form
 
     
     var noteTransaction = inventorApplication.TransactionManager.StartTransaction((_Document)inventorDrawingDoc,"Add Notes");
-    var activeSheet = inventorDrawingDoc.ActiveSheet;
-    // The offset is 0.5 sheet units in from the left border edge and down from the top border
-    // edge. For example, a border from (0,0) to (43,28) gives a point at (0.5, 27.5).
-    var noteLocation = inventorApplication.TransientGeometry.CreatePoint2d((activeSheet.Border.RangeBox.MinPoint.X + 0.5), (activeSheet.Border.RangeBox.MaxPoint.Y - 0.5));
-    // With nothing checked, noteText is empty and an empty note is still added.
-    var generalNote = activeSheet.DrawingNotes.GeneralNotes.AddFitted(noteLocation, noteText, System.Reflection.Missing.Value);
-    generalNote.HorizontalJustification = HorizontalTextAlignmentEnum.kAlignTextLeft;
-    generalNote.VerticalJustification = VerticalTextAlignmentEnum.kAlignTextUpper;
+    try
+    {
+        var activeSheet = inventorDrawingDoc.ActiveSheet;
+        // The offset is 0.5 sheet units in from the left border edge and down from the top border
+        // edge. For example, a border from (0,0) to (43,28) gives a point at (0.5, 27.5).
+        var noteLocation = inventorApplication.TransientGeometry.CreatePoint2d((activeSheet.Border.RangeBox.MinPoint.X + 0.5), (activeSheet.Border.RangeBox.MaxPoint.Y - 0.5));
+        // With nothing checked, noteText is empty and an empty note is still added.
+        var generalNote = activeSheet.DrawingNotes.GeneralNotes.AddFitted(noteLocation, noteText, System.Reflection.Missing.Value);
+        generalNote.HorizontalJustification = HorizontalTextAlignmentEnum.kAlignTextLeft;
+        generalNote.VerticalJustification = VerticalTextAlignmentEnum.kAlignTextUpper;
 
-    // End commits the note as one undoable "Add Notes" step. An exception before this line leaves
-    // the transaction unended.
-    noteTransaction.End();
+        // End commits the note as one undoable "Add Notes" step. An exception before this line
+        // aborts the transaction below, which undoes what was done within it.
+        noteTransaction.End();
+    }
+    catch (Exception ex)
+    {
+        // For example, a sheet with no border.
+        noteTransaction.Abort();
+        Interaction.MsgBox("The notes could not be placed: " + ex.Message, MsgBoxStyle.OkOnly, null);
+    }
 }
 }
 }

@@ -16,7 +16,7 @@ public interface FileManager { string GetTemplateFile(DocumentTypeEnum DocumentT
 public interface UserInterfaceManager { bool UserInteractionDisabled { get; set; } }
 public interface CommandManager { object Pick(SelectionFilterEnum Filter, string PromptText); }
 public interface TransactionManager { Transaction StartTransaction(_Document Document, string DisplayName); }
-public interface Transaction { void End(); }
+public interface Transaction { void End(); void Abort(); }
 
 public interface TransientGeometry { Point2d CreatePoint2d(double XCoord, double YCoord); }
 public interface Point2d { double X { get; set; } double Y { get; set; } }
