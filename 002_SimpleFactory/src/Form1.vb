@@ -216,8 +216,15 @@ Public Class Form1
             Dim shapeKey() As Byte = New Byte() {}
             drawDoc.ReferenceKeyManager.StringToKey(strCellKey, shapeKey)
             'bind key to the component occurrence in the assembly
-            Dim drawOcc As ComponentOccurrence = asmDoc.ReferenceKeyManager.BindKeyToObject(
-                shapeKey, 0)
+            Dim drawOcc As ComponentOccurrence
+            Try
+                drawOcc = asmDoc.ReferenceKeyManager.BindKeyToObject(
+                    shapeKey, 0)
+            Catch ex As Exception
+                ' The key binds to nothing once the component is deleted from the assembly; its
+                ' cell is left as it is and the other cells are still updated.
+                Continue For
+            End Try
 
             'check if component was moved or renamed
             Dim bModify As Boolean = False

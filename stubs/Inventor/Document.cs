@@ -306,5 +306,11 @@ namespace InventorStandIn
             foreach (var axis in new[] { "MinX", "MaxX" }) Set(axis, Number(axis) + X);
             foreach (var axis in new[] { "MinY", "MaxY" }) Set(axis, Number(axis) + Y);
         }
+
+        /// <summary>Deletes the occurrence from its assembly, as a user does.</summary>
+        public void Delete()
+        {
+            E.Remove();
+        }
     }
 }

@@ -44,7 +44,7 @@ Public Class SimpleLayoutTests
     End Sub
 
     <Fact>
-    Public Sub DoUpdateFollowsMovedAndRenamedOccurrencesOnly()
+    Public Sub DoUpdateFollowsMovedAndRenamedOccurrencesOnlyAndLeavesADeletedOnesCell()
         Using shown As New ShownForm(New SimpleFactory.Form1())
             shown.Click("btnCreateDrawing")
             m_assembly.ComponentDefinition.Occurrences.Item(1).Move(10, 5)
@@ -55,6 +55,15 @@ Public Class SimpleLayoutTests
         Assert.Equal({"10 5 50 25 Press:1 30 15", "50 5 120 15 Belt:1 85 10", "20 30 36 46 Robot:1 28 38"}, Cells(drawing))
         Assert.EndsWith("||10.000000;5.0000;50.0000;25.0000||Press:1", CellData(drawing, 0))
         Assert.EndsWith("||Belt:1", CellData(drawing, 1))
+
+        m_assembly.ComponentDefinition.Occurrences.Item(1).Delete()
+        m_assembly.ComponentDefinition.Occurrences.Item(1).Move(0, 5)
+        Using shown As New ShownForm(New SimpleFactory.Form1())
+            shown.Click("btnDoUpdate")
+        End Using
+        Assert.Equal({"10 5 50 25 Press:1 30 15", "50 10 120 20 Belt:1 85 15"}, Cells(drawing).Take(2))
+        Assert.True(m_app.ScreenUpdating)
+        Assert.False(m_app.UserInterfaceManager.UserInteractionDisabled)
     End Sub
 
     <Fact>
