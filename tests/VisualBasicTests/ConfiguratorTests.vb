@@ -62,10 +62,13 @@ Public Class ConfiguratorTests
         File.Copy(Path.Combine(m_templates, "Part.ipt"), Path.Combine(partOnly, "Part.ipt"))
         Dim missing As String = Path.Combine(m_folder, "missing")
         Dim sep As Char = Path.DirectorySeparatorChar
+        Dim bothPaths As String = "Invalid xml file specified.  It must give both a ""TemplatePath"" and a ""ResultsPath"" element."
         Dim cases = {({"<Configurations />", "Invalid xml file specified.  It does not contain the ""ConfiguratorData"" element."}),
                      ({Xml("", templates:=missing), "The specified template path does not exist."}),
                      ({Xml("", templates:=partOnly), $"The template file ""{partOnly}{sep}Drawing.idw"" does not exist."}),
                      ({Xml("", results:=missing), "The specified result path does not exist."}),
+                     ({$"<ConfiguratorData><TemplatePath>{m_templates}</TemplatePath><Configuration name=""A"" /></ConfiguratorData>", bothPaths}),
+                     ({Xml("<Configuration name=""A"" />", templates:=""), bothPaths}),
                      ({Xml("<Configuration />"), "Attribute ""name"" does not exist for a configuration: <Configuration />"}),
                      ({Xml("<Configuration name=""A""><P>1 mm</P></Configuration>"), "Attribute ""name"" does not exist for a parameter: <P>1 mm</P>"})}
         Dim status As String() = Nothing

@@ -212,7 +212,7 @@ Public Class Form1
     ''' Returns False after showing a message at the first problem, and the ByRef arguments may then
     ''' be partly filled. Children of the root other than the three known names are ignored. A
     ''' repeated TemplatePath or ResultsPath keeps the last one. A file with no Configuration
-    ''' elements returns True with an empty Configs.
+    ''' elements returns True with an empty Configs; one with configurations needs both paths.
     ''' </summary>
     Private Function ReadConfigsFromXML(XMLFilename As String,
                                         ByRef TemplatePath As String,
@@ -243,9 +243,10 @@ Public Class Form1
             Select Case Node.Name
                 Case "TemplatePath"
                     TemplatePath = Node.InnerText
+                    ' An empty element leaves the path empty, which is reported below.
+                    If TemplatePath = "" Then Exit Select
                     ' A trailing path separator is added so file names can be appended directly,
-                    ' e.g. Templates becomes Templates/. An empty element gives index -1 and throws an
-                    ' exception this function does not catch.
+                    ' e.g. Templates becomes Templates/.
                     If TemplatePath(TemplatePath.Length - 1) <> IO.Path.DirectorySeparatorChar Then TemplatePath = TemplatePath & IO.Path.DirectorySeparatorChar
                     If Not IO.Directory.Exists(TemplatePath) Then
                         MsgBox("The specified template path does not exist.")
@@ -264,6 +265,7 @@ Public Class Form1
 
                 Case "ResultsPath"
                     ResultsPath = Node.InnerText
+                    If ResultsPath = "" Then Exit Select
                     If ResultsPath(ResultsPath.Length - 1) <> IO.Path.DirectorySeparatorChar Then ResultsPath = ResultsPath & IO.Path.DirectorySeparatorChar
                     ' The results folder itself must already exist; only the subfolders for each
                     ' configuration are created later.
@@ -317,6 +319,12 @@ Public Class Form1
             Node = Node.NextSibling
         Loop
 
+        ' Without either path the templates and results would be looked for in the working
+        ' directory, and its folders named as configurations deleted.
+        If Configs.Count > 0 And (TemplatePath = "" Or ResultsPath = "") Then
+            MsgBox("Invalid xml file specified.  It must give both a ""TemplatePath"" and a ""ResultsPath"" element.")
+            Return False
+        End If
         Return True
     End Function
 
