@@ -105,12 +105,12 @@ Public Class Form1
             ballonData = ballonData.OrderBy(Function(bData) bData.Angle).ToList
         End If
 
-        For talon = 0 To ballonData.Count - 1
+        For i = 0 To ballonData.Count - 1
 
             ' If the picked balloon is not found, startIndex stays 0 and numbering starts at the
             ' first sorted balloon.
-            If ballonData(talon).Balloon Is oStartBalloon Then
-                startIndex = talon
+            If ballonData(i).Balloon Is oStartBalloon Then
+                startIndex = i
                 Exit For
             End If
         Next
