@@ -11,7 +11,6 @@ Public Class frmEditTitleBlock
     End Sub
 
     Private Sub date_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtDrawnDate.MouseClick, _
-                                                                                                                txtDrawnDate.MouseClick, _
                                                                                                                 txtCheckedDate.MouseClick, _
                                                                                                                 txtQADate.MouseClick, _
                                                                                                                 txtMFGDate.MouseClick, _
