@@ -106,18 +106,16 @@ namespace CustomNotes
             [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set
             {
-                System.EventHandler value2 = btnCancel_Click;
-                var withEventsField_btnCancel = _btnCancel;
-                if (withEventsField_btnCancel != null)
+                System.EventHandler handler = btnCancel_Click;
+                if (_btnCancel != null)
                 {
-                    withEventsField_btnCancel.Click -= value2;
+                    _btnCancel.Click -= handler;
                 }
 
                 _btnCancel = value;
-                withEventsField_btnCancel = _btnCancel;
-                if (withEventsField_btnCancel != null)
+                if (_btnCancel != null)
                 {
-                    withEventsField_btnCancel.Click += value2;
+                    _btnCancel.Click += handler;
                 }
             }
         }
@@ -132,18 +130,16 @@ namespace CustomNotes
             [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set
             {
-                System.EventHandler value2 = btnPlace_Click;
-                var withEventsField_btnPlace = _btnPlace;
-                if (withEventsField_btnPlace != null)
+                System.EventHandler handler = btnPlace_Click;
+                if (_btnPlace != null)
                 {
-                    withEventsField_btnPlace.Click -= value2;
+                    _btnPlace.Click -= handler;
                 }
 
                 _btnPlace = value;
-                withEventsField_btnPlace = _btnPlace;
-                if (withEventsField_btnPlace != null)
+                if (_btnPlace != null)
                 {
-                    withEventsField_btnPlace.Click += value2;
+                    _btnPlace.Click += handler;
                 }
             }
         }
