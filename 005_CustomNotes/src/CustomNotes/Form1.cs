@@ -7,9 +7,6 @@ using System.Xml;
 using Inventor;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using DrawingDocument = Inventor.DrawingDocument;
-using Point2d = Inventor.Point2d;
-using Sheet = Inventor.Sheet;
 namespace CustomNotes
 {
 public partial class Form1 : System.Windows.Forms.Form
@@ -90,11 +87,11 @@ public partial class Form1 : System.Windows.Forms.Form
             var itemText = m_noteList[noteKey];
             // The first checked item has no leading "<Br/>". For example, two items with numbering
             // on give "1. A<Br/>2. B".
-            if ((noteText == ""))
+            if (noteText == "")
             {
                 if (chkAddNumbers.Checked)
                 {
-                    noteCounter = (noteCounter + 1);
+                    noteCounter = noteCounter + 1;
                     noteText = noteCounter.ToString() + ". " + itemText;
                 }
                 else
@@ -104,12 +101,12 @@ public partial class Form1 : System.Windows.Forms.Form
             }
             else if (chkAddNumbers.Checked)
             {
-                noteCounter = (noteCounter + 1);
-                noteText = (noteText + ("<Br/>" + (noteCounter.ToString() + ". ")) + itemText);
+                noteCounter = noteCounter + 1;
+                noteText = noteText + "<Br/>" + noteCounter.ToString() + ". " + itemText;
             }
             else
             {
-                noteText = (noteText + ("<Br/>" + itemText));
+                noteText = noteText + "<Br/>" + itemText;
             }
         
     }
@@ -138,7 +135,7 @@ public partial class Form1 : System.Windows.Forms.Form
         var activeSheet = inventorDrawingDoc.ActiveSheet;
         // The offset is 0.5 sheet units in from the left border edge and down from the top border
         // edge. For example, a border from (0,0) to (43,28) gives a point at (0.5, 27.5).
-        var noteLocation = inventorApplication.TransientGeometry.CreatePoint2d((activeSheet.Border.RangeBox.MinPoint.X + 0.5), (activeSheet.Border.RangeBox.MaxPoint.Y - 0.5));
+        var noteLocation = inventorApplication.TransientGeometry.CreatePoint2d(activeSheet.Border.RangeBox.MinPoint.X + 0.5, activeSheet.Border.RangeBox.MaxPoint.Y - 0.5);
         // With nothing checked, noteText is empty and an empty note is still added.
         var generalNote = activeSheet.DrawingNotes.GeneralNotes.AddFitted(noteLocation, noteText, System.Reflection.Missing.Value);
         generalNote.HorizontalJustification = HorizontalTextAlignmentEnum.kAlignTextLeft;
