@@ -156,7 +156,7 @@ namespace AutoDrawing
 			invSheet = invDrawing.Sheets.Add(DrawingSheetSizeEnum.kCDrawingSheetSize, PageOrientationTypeEnum.kLandscapePageOrientation, "Sample Sheet");
 			//Add a border
 			Border invBorder;
-			invBorder = (Border)invSheet.AddDefaultBorder();
+			invBorder = invSheet.AddDefaultBorder();
 			//Add a title block
 			TitleBlockDefinition invTitleDef;
 			// The title block definition is looked up by name and must exist in the drawing
@@ -230,7 +230,7 @@ namespace AutoDrawing
 			DetailDrawingView invDetailView;
 			// Coordinates here and in the other view calls are sheet positions; the detail is
 			// taken around (25, 17.5) of the section view and placed at (42, 17).
-			invDetailView = invSheet.DrawingViews.AddDetailView((DrawingView)invSectionView, invTransGeom.CreatePoint2d(42, 17), DrawingViewStyleEnum.kFromBaseDrawingViewStyle, true, invTransGeom.CreatePoint2d(25, 17.5), 2, Type.Missing, 16, true, "A", true);
+			invDetailView = invSheet.DrawingViews.AddDetailView(invSectionView, invTransGeom.CreatePoint2d(42, 17), DrawingViewStyleEnum.kFromBaseDrawingViewStyle, true, invTransGeom.CreatePoint2d(25, 17.5), 2, Type.Missing, 16, true, "A", true);
 
 			//Dimension curves in views
 			Interaction.MsgBox("Create dimensions to the curves in the views.", MsgBoxStyle.OkOnly);
@@ -268,16 +268,16 @@ namespace AutoDrawing
 			GeneralDimensions invDimensions;
 			invDimensions = invSheet.DrawingDimensions.GeneralDimensions;
 			GeneralDimension invDimension;
-			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 15), invSheet.CreateGeometryIntent(invLinearCurve), invSheet.CreateGeometryIntent(invLinearCurve2), DimensionTypeEnum.kVerticalDimensionType);
-			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(12, 7), invSheet.CreateGeometryIntent(invLinearCurve3), invSheet.CreateGeometryIntent(invLinearCurve4), DimensionTypeEnum.kHorizontalDimensionType);
-			invDimension = (GeneralDimension)invDimensions.AddRadius(invTransGeom.CreatePoint2d(19, 22), invSheet.CreateGeometryIntent(invRadCurve));
-			invDimension = (GeneralDimension)invDimensions.AddDiameter(invTransGeom.CreatePoint2d(5, 9), invSheet.CreateGeometryIntent(invDiaCurve));
+			invDimension = invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 15), invSheet.CreateGeometryIntent(invLinearCurve), invSheet.CreateGeometryIntent(invLinearCurve2), DimensionTypeEnum.kVerticalDimensionType);
+			invDimension = invDimensions.AddLinear(invTransGeom.CreatePoint2d(12, 7), invSheet.CreateGeometryIntent(invLinearCurve3), invSheet.CreateGeometryIntent(invLinearCurve4), DimensionTypeEnum.kHorizontalDimensionType);
+			invDimension = invDimensions.AddRadius(invTransGeom.CreatePoint2d(19, 22), invSheet.CreateGeometryIntent(invRadCurve));
+			invDimension = invDimensions.AddDiameter(invTransGeom.CreatePoint2d(5, 9), invSheet.CreateGeometryIntent(invDiaCurve));
 			// Start-point intents measure between curve endpoints rather than between whole lines.
-			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 32.5), invSheet.CreateGeometryIntent(invVertCurve, PointIntentEnum.kStartPointIntent), invSheet.CreateGeometryIntent(invVertCurve3, PointIntentEnum.kStartPointIntent), DimensionTypeEnum.kVerticalDimensionType);
-			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 30), invSheet.CreateGeometryIntent(invVertCurve, PointIntentEnum.kStartPointIntent), invSheet.CreateGeometryIntent(invVertCurve2), DimensionTypeEnum.kVerticalDimensionType);
+			invDimension = invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 32.5), invSheet.CreateGeometryIntent(invVertCurve, PointIntentEnum.kStartPointIntent), invSheet.CreateGeometryIntent(invVertCurve3, PointIntentEnum.kStartPointIntent), DimensionTypeEnum.kVerticalDimensionType);
+			invDimension = invDimensions.AddLinear(invTransGeom.CreatePoint2d(19, 30), invSheet.CreateGeometryIntent(invVertCurve, PointIntentEnum.kStartPointIntent), invSheet.CreateGeometryIntent(invVertCurve2), DimensionTypeEnum.kVerticalDimensionType);
 			// With Type.Missing as the second intent the dimension measures the single curve's own
 			// length.
-			invDimension = (GeneralDimension)invDimensions.AddLinear(invTransGeom.CreatePoint2d(12, 25), invSheet.CreateGeometryIntent(invVertCurve2), Type.Missing, DimensionTypeEnum.kHorizontalDimensionType);
+			invDimension = invDimensions.AddLinear(invTransGeom.CreatePoint2d(12, 25), invSheet.CreateGeometryIntent(invVertCurve2), Type.Missing, DimensionTypeEnum.kHorizontalDimensionType);
 			//Create a leader note
 			Interaction.MsgBox("Create a text box with a leader.", MsgBoxStyle.OkOnly);
 			DrawingCurve invLeaderCurve;
@@ -289,7 +289,7 @@ namespace AutoDrawing
 			invLeaderColl.Add(invTransGeom.CreatePoint2d(38, 21));
 			// The second leader point is attached at parameter 0.6 along the detail curve, so it
 			// follows the geometry if the view moves.
-			invLeaderColl.Add(invSheet.CreateGeometryIntent(invLeaderCurve, (double)0.6));
+			invLeaderColl.Add(invSheet.CreateGeometryIntent(invLeaderCurve, 0.6));
 			LeaderNote invLeaderNote;
 			invLeaderNote = invSheet.DrawingNotes.LeaderNotes.Add(invLeaderColl, "Text with a leader");
 		}
