@@ -6,7 +6,7 @@ Namespace Configurator
 Public Class Form1
 
     'I am using Classes to store all of the information.  I define two classes and a collection of classes
-    '(see Class1.vb).  The Configurations collection is a collection of Configuration collections.  The
+    '(see Configurations.vb).  The Configurations collection is a collection of Configuration collections.  The
     'Configuration collection is a collection of ParameterValue classes.
     '
     'This method does not assume that you have a known set of parameters, but it will use whatever
